@@ -1,0 +1,55 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Button56 As Button
+    Friend WithEvents Button57 As Button
+    Friend WithEvents Button58 As Button
+    Friend WithEvents Button59 As Button
+    Friend WithEvents Button60 As Button
+    Friend WithEvents Button61 As Button
+    Friend WithEvents Button62 As Button
+    Friend WithEvents Button63 As Button
+    Friend WithEvents Button68 As Button
+    Friend WithEvents Button67 As Button
+    Friend WithEvents Button66 As Button
+    Friend WithEvents Button65 As Button
+    Friend WithEvents Button28 As Button
+    Friend WithEvents VScrollBar1 As VScrollBar
+    Friend WithEvents VScrollBar2 As VScrollBar
+    Friend WithEvents VScrollBar3 As VScrollBar
+    Friend WithEvents VScrollBar4 As VScrollBar
+    Friend WithEvents GroupBox13 As GroupBox
+    Friend WithEvents Button6 As Button
+    Friend WithEvents Button5 As Button
+    Friend WithEvents NumericUpDown25 As NumericUpDown
+    Friend WithEvents Button7 As Button
+    Friend WithEvents GroupBox14 As GroupBox
+    Friend WithEvents Button17 As Button
+    Friend WithEvents Button9 As Button
+    Friend WithEvents Button8 As Button
+    Friend WithEvents Label4 As Label
+    Friend WithEvents DataGridView1 As DataGridView
+    Friend WithEvents Column1 As DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As DataGridViewTextBoxColumn
+    Friend WithEvents ProgressBar1 As ProgressBar
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Button71 As Button
+    Friend WithEvents Button70 As Button
+    Friend WithEvents Button72 As Button
+    Friend WithEvents Timer2 As Timer
+    Friend WithEvents Button73 As Button
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Button74 As Button
+    Friend WithEvents Button69 As Button
+    Friend WithEvents Button64 As Button
+    Friend WithEvents Button27 As Button
+    Friend WithEvents ColorDialog1 As ColorDialog
+    Friend WithEvents Button75 As Button
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents Button76 As Button
+    Friend WithEvents Button77 As Button
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Button78 As Button
+    Friend WithEvents PictureBox2 As PictureBox
+    Friend WithEvents Button79 As Button
+End Class
