@@ -40,10 +40,4 @@ Partial Class Form1
     Friend WithEvents Button89 As Button
     Friend WithEvents Button90 As Button
 
-    Public Structure Set_color_ws2019t4
-        Public Back_Color As Integer
-        Public Grid_Color As Integer
-        Public Trace_Color As Integer
-        Public Grid_Enable As Byte
-    End Structure
 End Class

@@ -145,6 +145,13 @@ Partial Public Class Form1
     Dim hold_updown_time_allarm_contast(5) As Short
     Dim data_rx_value(10100) As Long
     Dim DATA_RX_SAVED(10100) As Long
+    Dim sound_on_off As Byte
+    Dim led_blinking_on As Byte
+    Dim button_tamper_pressed As Byte
+    Dim Start_Read_Alrm_Status As Byte
+    Dim valore_fondo_scala_adc As Integer
+    Dim X_picturebox1 As Integer
+    Dim dato_invio As String
 
     Public Sub New()
         InitializeComponent()
