@@ -180,3 +180,12 @@ Public Module Ui
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 End Module
+
+Public Module Board
+    ''' <summary>The frames the stand-in board has received so far that contain text, from its log.</summary>
+    Public Function BoardFrames(text As String) As List(Of String)
+        Using reader As New StreamReader(New FileStream(Environment.GetEnvironmentVariable("BOARD_LOG"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return Split(reader.ReadToEnd(), vbLf).Where(Function(l) l.StartsWith("<- ") And l.Contains(text)).ToList()
+        End Using
+    End Function
+End Module

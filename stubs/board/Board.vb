@@ -261,7 +261,7 @@ Module Board
             Dim t = 0
             Dim up = True
             Do
-                t += NextRandom(seed, 50, 800)
+                t += NextRandom(seed, 20, 400)
                 Dim length = NextRandom(seed, 10, 600)
                 For k = t To Math.Min(t + length, count) - 1
                     samples(k) = channel.RestingLevel + If(up, height, -height)
