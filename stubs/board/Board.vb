@@ -63,6 +63,13 @@ Module Board
             End Select
         Next
 
+        ' One frame of each kind is answered before the line is served, so that compiling this
+        ' code does not delay the first real replies past the program's short waits.
+        For Each frame In {"srch;", "CRCR;", "rRrR;"}
+            Answer(MAC & If(frame = "rRrR;", Digits(serial) & "XXXX", "55556666") & "000100040000" & frame)
+        Next
+        Console.Error.WriteLine("ready")
+
         Dim input = Console.OpenStandardInput()
         Dim output = Console.OpenStandardOutput()
         Dim line As New Text.StringBuilder()
