@@ -129,7 +129,7 @@ Module Board
                 Return Capture(channel, ch, value)
             Case "CWCW;", "CRCR;"
                 If family <> "55556666" Then Return Nothing
-                Dim result = Calibration(address, fieldA, channel, code = "CWCW;", value)
+                Dim result = Calibration(address, channel, code = "CWCW;", value)
                 If result < 0 Then Return Nothing
                 Return frame.Substring(0, 32) & Digits(result) & "CACA;" & vbCrLf
             Case "wWwW;", "rRrR;"
@@ -143,7 +143,7 @@ Module Board
     End Function
 
     ''' <summary>The calibration family: the value to send back, or -1 for no reply.</summary>
-    Function Calibration(address As String, fieldA As String, channel As Channel, write As Boolean, value As Integer) As Integer
+    Function Calibration(address As String, channel As Channel, write As Boolean, value As Integer) As Integer
         Select Case address
             Case "0001"
                 If write Then serial = Math.Min(value, 9999)
