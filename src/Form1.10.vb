@@ -736,6 +736,8 @@ Partial Public Class Form1
 
             End If
         End If
+        drawing.Dispose()
+        Penna_rossa.Dispose()
 
         Dim percorso As String = ""
         Dim file_name As String = "WS2019T4_Data.bin"

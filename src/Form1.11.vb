@@ -98,6 +98,7 @@ Partial Public Class Form1
             y0 = data_rx_value(i)
         Next
         grafico.Dispose()
+        penna.Dispose()
 
     End Sub
 
@@ -118,6 +119,7 @@ Partial Public Class Form1
         If myDialogResult = DialogResult.OK Then
             ' If the dialog is cancelled, the old trace pen is kept, but the settings are still
             ' saved and the trace redrawn.
+            Penna20.Dispose()
             Penna20 = New Pen(ColorDialog1.Color)
         End If
         '-----------------------------------------------------------------------
@@ -196,8 +198,8 @@ Partial Public Class Form1
         '-----------------------------------------------------------------------------------
         If MODO_LAVORO = 1 Then
 
+            grafico.Clear(Color.Black)
             If Grid_enable = 1 Then
-                grafico.Clear(Color.Black)
                 For idx = 1 To 12
                     y22 = matrice_valore_sensibilità(idx) / 10
                     grafico.DrawLine(Penna10, 0, y22, 1000, y22)
@@ -277,6 +279,8 @@ Partial Public Class Form1
         End If
 
 
+        penna.Dispose()
+        penna_dimgray.Dispose()
     End Sub
 
     Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
@@ -345,8 +349,8 @@ Partial Public Class Form1
         '-----------------------------------------------------------------------------------
         If MODO_LAVORO = 1 Then
 
+            grafico.Clear(Color.Black)
             If Grid_enable = 1 Then
-                grafico.Clear(Color.Black)
                 For idx = 1 To 12
                     y22 = matrice_valore_sensibilità(idx) / 10
                     grafico.DrawLine(Penna10, 0, y22, 1000, y22)
@@ -423,6 +427,8 @@ Partial Public Class Form1
 
         End If
 
+        penna.Dispose()
+        penna_dimgray.Dispose()
     End Sub
 
     Private Sub Button80_Click(sender As Object, e As EventArgs) Handles Button80.Click

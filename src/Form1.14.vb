@@ -419,6 +419,7 @@ Partial Public Class Form1
                 ' Lines drawn through CreateGraphics are not kept; the next repaint of PictureBox1
                 ' erases them.
                 g = PictureBox1.CreateGraphics()
+                g.Clear(Color.Black)
                 Dim penna2 As New System.Drawing.Pen(Color.Red, 1)
                 ' The product must fit a UShort, 0 to 65535. For example, 65 gives 65000; a larger
                 ' result throws OverflowException.
@@ -530,6 +531,8 @@ Partial Public Class Form1
                     ' The threshold line is drawn after the grid so the new grid lines do not
                     ' cover it. The trace is not redrawn here.
                     g.DrawLine(penna2, 0, y, 1000, y)
+                    g.Dispose()
+                    penna2.Dispose()
                 End If
             End If
         End If

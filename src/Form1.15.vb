@@ -99,6 +99,7 @@ Partial Public Class Form1
                 Grafica.DrawLine(Penna10, a, 0, a, 250)
 
             Next
+            Grafica.Dispose()
         End If
         ' Runs whether or not the grid was drawn, so the timer never fires twice without being
         ' re-enabled.

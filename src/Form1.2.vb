@@ -79,28 +79,28 @@ Partial Public Class Form1
                             ' A value outside the scroll bar's Minimum..Maximum range raises
                             ' ArgumentOutOfRangeException.
                             VScrollBar1.Value = valore_offset_segnale_sensori(ingresso)
-                            Button4.BackColor = Color.Silver
+                            Button65.BackColor = Color.Silver
                             My_delay(1500)
                             Button4.BackColor = Color.Silver
 
                         Case 2
                             Button66.Text = "OffSet  ch2  " & valore_offset_segnale_sensori(ingresso)
                             VScrollBar2.Value = valore_offset_segnale_sensori(ingresso)
-                            Button10.BackColor = Color.Silver
+                            Button66.BackColor = Color.Silver
                             My_delay(1500)
                             Button10.BackColor = Color.Silver
 
                         Case 3
                             Button67.Text = "OffSet  ch3  " & valore_offset_segnale_sensori(ingresso)
                             VScrollBar3.Value = valore_offset_segnale_sensori(ingresso)
-                            Button11.BackColor = Color.Silver
+                            Button67.BackColor = Color.Silver
                             My_delay(1500)
                             Button11.BackColor = Color.Silver
 
                         Case 4
                             Button68.Text = "OffSet  ch4  " & valore_offset_segnale_sensori(ingresso)
                             VScrollBar4.Value = valore_offset_segnale_sensori(ingresso)
-                            Button12.BackColor = Color.Silver
+                            Button68.BackColor = Color.Silver
                             My_delay(1500)
                             Button12.BackColor = Color.Silver
 

@@ -432,189 +432,195 @@ Partial Public Class Form1
 
         ' The port is opened at 115200 baud with no parity for this one capture. The Using block
         ' closes it before the samples are parsed.
-        Using comPort As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, 115200, Parity.None)
-            If numero_ingresso < 10 Then
-                ' The channel number goes into the request as 4 digits; channel 3 becomes "0003".
-                valore_v_grid = "000" & Mid(Str(numero_ingresso), 2, 1)
-            End If
-            If numero_ingresso > 9 And numero_ingresso < 100 Then
-                valore_v_grid = "00" & Mid(Str(numero_ingresso), 2, 2)
-            End If
-            If numero_ingresso > 99 And numero_ingresso < 1000 Then
-                valore_v_grid = "0" & Mid(Str(numero_ingresso), 2, 3)
-            End If
-            If numero_ingresso > 999 Then
-                valore_v_grid = Mid(Str(numero_ingresso), 2, 4)
-            End If
+        Try
+            Using comPort As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, 115200, Parity.None)
+                If numero_ingresso < 10 Then
+                    ' The channel number goes into the request as 4 digits; channel 3 becomes "0003".
+                    valore_v_grid = "000" & Mid(Str(numero_ingresso), 2, 1)
+                End If
+                If numero_ingresso > 9 And numero_ingresso < 100 Then
+                    valore_v_grid = "00" & Mid(Str(numero_ingresso), 2, 2)
+                End If
+                If numero_ingresso > 99 And numero_ingresso < 1000 Then
+                    valore_v_grid = "0" & Mid(Str(numero_ingresso), 2, 3)
+                End If
+                If numero_ingresso > 999 Then
+                    valore_v_grid = Mid(Str(numero_ingresso), 2, 4)
+                End If
 
-            returnStr = comPort.ReadExisting
-            valore_trasmit = velocità_oscilloscopio * 1000
+                returnStr = comPort.ReadExisting
+                valore_trasmit = velocità_oscilloscopio * 1000
 
-            ' Speed 10 would ask for 10000 samples, which does not fit the 4-digit count field, so
-            ' the count is held at 9999.
-            If valore_trasmit > 9999 Then
-                valore_trasmit = 9999
-            End If
+                ' Speed 10 would ask for 10000 samples, which does not fit the 4-digit count field, so
+                ' the count is held at 9999.
+                If valore_trasmit > 9999 Then
+                    valore_trasmit = 9999
+                End If
 
-            If valore_trasmit > 99 And valore_trasmit < 1000 Then
-                ' Str puts a leading space before a positive number, and Mid from position 2
-                ' removes it. Counts of 100 to 999 get one leading zero, so the field is always 4
-                ' digits.
-                dato_invio_grid = "0" & Mid(Str(valore_trasmit), 2, 3)
-            End If
-            If valore_trasmit > 999 Then
-                dato_invio_grid = Mid(Str(valore_trasmit), 2, 4)
-            End If
+                If valore_trasmit > 99 And valore_trasmit < 1000 Then
+                    ' Str puts a leading space before a positive number, and Mid from position 2
+                    ' removes it. Counts of 100 to 999 get one leading zero, so the field is always 4
+                    ' digits.
+                    dato_invio_grid = "0" & Mid(Str(valore_trasmit), 2, 3)
+                End If
+                If valore_trasmit > 999 Then
+                    dato_invio_grid = Mid(Str(valore_trasmit), 2, 4)
+                End If
 
-            dato_invio_grid = "0005" & dato_invio_grid
-            ' Each sample arrives as a 6-character frame, plus one more character. Speed 2 asks
-            ' for 2000 samples, so 12001 characters are expected.
-            indice_trasmissione = valore_trasmit * 6 + 1
-            ProgressBar1.Value = 0
-            ProgressBar1.Minimum = 0
-            ProgressBar1.Maximum = indice_trasmissione
-            contatore_oscilloscopio_start = Environment.TickCount
-            ' Request layout: fixed header, then the 4-digit channel, then "0005", then the
-            ' 4-digit sample count, then oscilloscope_data_request.
-            dato_invio = "ff8012130804196055556666" & valore_v_grid & dato_invio_grid & oscilloscope_data_request
-            ' Bytes still pending are dropped just before the request goes out, but text already
-            ' taken into returnStr above stays there and counts toward the expected length.
-            comPort.DiscardInBuffer()
-            ' Entries 1 to 10 hold a time budget in milliseconds for each speed setting; adding
-            ' the start tick turns the entry into an absolute deadline. Speed 3 gives start +
-            ' 6210. Entries 0 and 11 stay 0, so those speeds make the deadline the start tick and
-            ' the loop ends after one pass; any speed outside 0 to 11 is out of the array's range.
-            init_array_valori_temporali(velocità_oscilloscopio) = init_array_valori_temporali(velocità_oscilloscopio) + contatore_oscilloscopio_start
-            comPort.WriteLine(dato_invio)
+                dato_invio_grid = "0005" & dato_invio_grid
+                ' Each sample arrives as a 6-character frame, plus one more character. Speed 2 asks
+                ' for 2000 samples, so 12001 characters are expected.
+                indice_trasmissione = valore_trasmit * 6 + 1
+                ProgressBar1.Value = 0
+                ProgressBar1.Minimum = 0
+                ProgressBar1.Maximum = indice_trasmissione
+                contatore_oscilloscopio_start = Environment.TickCount
+                ' Request layout: fixed header, then the 4-digit channel, then "0005", then the
+                ' 4-digit sample count, then oscilloscope_data_request.
+                dato_invio = "ff8012130804196055556666" & valore_v_grid & dato_invio_grid & oscilloscope_data_request
+                ' Bytes still pending are dropped just before the request goes out, but text already
+                ' taken into returnStr above stays there and counts toward the expected length.
+                comPort.DiscardInBuffer()
+                ' Entries 1 to 10 hold a time budget in milliseconds for each speed setting; adding
+                ' the start tick turns the entry into an absolute deadline. Speed 3 gives start +
+                ' 6210. Entries 0 and 11 stay 0, so those speeds make the deadline the start tick and
+                ' the loop ends after one pass; any speed outside 0 to 11 is out of the array's range.
+                init_array_valori_temporali(velocità_oscilloscopio) = init_array_valori_temporali(velocità_oscilloscopio) + contatore_oscilloscopio_start
+                comPort.WriteLine(dato_invio)
 
-            ' The loop blocks the UI thread. It ends when the expected character count has arrived
-            ' or the deadline has passed, whichever comes first.
-            Do
-                returnStr &= comPort.ReadExisting
+                ' The loop blocks the UI thread. It ends when the expected character count has arrived
+                ' or the deadline has passed, whichever comes first.
+                Do
+                    returnStr &= comPort.ReadExisting
+                    contatore_oscilloscopio_stop = Environment.TickCount
+                    indice_ricezione = Len(returnStr)
+                    ProgressBar1.Value = Math.Min(indice_ricezione, indice_trasmissione)
+
+                    If init_array_valori_temporali(velocità_oscilloscopio) < contatore_oscilloscopio_stop Then
+
+                        Exit Do
+
+                    End If
+
+
+                Loop While indice_ricezione < indice_trasmissione
+
                 contatore_oscilloscopio_stop = Environment.TickCount
-                indice_ricezione = Len(returnStr)
-                ProgressBar1.Value = indice_ricezione
+                valore = Str(contatore_oscilloscopio_stop - contatore_oscilloscopio_start)
+                ProgressBar1.Value = Math.Min(indice_ricezione, indice_trasmissione)
+            End Using
 
-                If init_array_valori_temporali(velocità_oscilloscopio) < contatore_oscilloscopio_stop Then
+            ' Only an exact length match is parsed. A short read after the deadline, or any surplus
+            ' text, ends in the "wrong serial data" message and nothing is plotted.
+            If indice_ricezione = indice_trasmissione Then
+                data_rx_value(1) = Mid(returnStr, 1, 4)
+                ' The raw texts are kept in DATA_RX_SAVED because the loop below overwrites
+                ' data_rx_value in place with pixel rows.
+                DATA_RX_SAVED(1) = data_rx_value(1)
+                For contatore_oscilloscopio = 1 To valore_trasmit - 1
+                    ' Sample k is the 4 characters starting at (k - 1) * 6 + 1, so the 2 trailing
+                    ' characters of each frame are skipped. Sample 3 starts at character 13.
+                    data_rx_value(contatore_oscilloscopio + 1) = Mid(returnStr, contatore_oscilloscopio * 6 + 1, 4)
+                    DATA_RX_SAVED(contatore_oscilloscopio + 1) = data_rx_value(contatore_oscilloscopio + 1)
+                Next
 
-                    Exit Do
+                For contatore_oscilloscopio = 1 To valore_trasmit
 
-                End If
+                    If MODO_LAVORO = 10 Then
+                        ' In mode 10 the reading is halved, truncated, then divided by 10 and
+                        ' truncated again, with no folding. A reading of 2490 gives 1245, then 124.
+                        data_rx_value(contatore_oscilloscopio) = Int(data_rx_value(contatore_oscilloscopio) / 2)
+                        data_rx_value(contatore_oscilloscopio) = Int(data_rx_value(contatore_oscilloscopio) / 10)
 
+                    Else
 
-            Loop While indice_ricezione < indice_trasmissione
+                        If data_rx_value(contatore_oscilloscopio) > 2500 Then
+                            sign_class = 1
+                        End If
 
-            contatore_oscilloscopio_stop = Environment.TickCount
-            valore = Str(contatore_oscilloscopio_stop - contatore_oscilloscopio_start)
-            ProgressBar1.Value = indice_ricezione
-        End Using
+                        If data_rx_value(contatore_oscilloscopio) < 2500 Then
+                            sign_class = 2
+                        End If
 
-        ' Only an exact length match is parsed. A short read after the deadline, or any surplus
-        ' text, ends in the "wrong serial data" message and nothing is plotted.
-        If indice_ricezione = indice_trasmissione Then
-            data_rx_value(1) = Mid(returnStr, 1, 4)
-            ' The raw texts are kept in DATA_RX_SAVED because the loop below overwrites
-            ' data_rx_value in place with pixel rows.
-            DATA_RX_SAVED(1) = data_rx_value(1)
-            For contatore_oscilloscopio = 1 To valore_trasmit - 1
-                ' Sample k is the 4 characters starting at (k - 1) * 6 + 1, so the 2 trailing
-                ' characters of each frame are skipped. Sample 3 starts at character 13.
-                data_rx_value(contatore_oscilloscopio + 1) = Mid(returnStr, contatore_oscilloscopio * 6 + 1, 4)
-                DATA_RX_SAVED(contatore_oscilloscopio + 1) = data_rx_value(contatore_oscilloscopio + 1)
-            Next
+                        If data_rx_value(contatore_oscilloscopio) = 2500 Then
+                            sign_class = 3
+                        End If
 
-            For contatore_oscilloscopio = 1 To valore_trasmit
+                        Select Case sign_class
 
-                If MODO_LAVORO = 10 Then
-                    ' In mode 10 the reading is halved, truncated, then divided by 10 and
-                    ' truncated again, with no folding. A reading of 2490 gives 1245, then 124.
-                    data_rx_value(contatore_oscilloscopio) = Int(data_rx_value(contatore_oscilloscopio) / 2)
-                    data_rx_value(contatore_oscilloscopio) = Int(data_rx_value(contatore_oscilloscopio) / 10)
+                            Case 1
+                                data_rx_value(contatore_oscilloscopio) = data_rx_value(contatore_oscilloscopio) - 2500
 
-                Else
+                            Case 2
+                                data_rx_value(contatore_oscilloscopio) = 2500 - data_rx_value(contatore_oscilloscopio)
 
-                    If data_rx_value(contatore_oscilloscopio) > 2500 Then
-                        sign_class = 1
+                            Case 3
+
+                                data_rx_value(contatore_oscilloscopio) = 0
+
+                        End Select
+
+                        ' Both sides of the 2500 midpoint fold onto the same row, and a larger
+                        ' distance gives a smaller y, which is higher on screen. Readings of 2700 and
+                        ' 2300 both give 200, then (2500 - 200) / 10 = 230. A reading of 2500 gives
+                        ' the bottom row, 250. Readings from 0 to 5000 land on rows 0 to 250.
+                        data_rx_value(contatore_oscilloscopio) = Int((2500 - data_rx_value(contatore_oscilloscopio)) / 10)
+
                     End If
 
-                    If data_rx_value(contatore_oscilloscopio) < 2500 Then
-                        sign_class = 2
-                    End If
+                Next
 
-                    If data_rx_value(contatore_oscilloscopio) = 2500 Then
-                        sign_class = 3
-                    End If
+                start_oscilloscope = 1
+                end_oscilloscope = data_rx_value(1)
 
-                    Select Case sign_class
+                For contatore_oscilloscopio = 2 To valore_trasmit
 
-                        Case 1
-                            data_rx_value(contatore_oscilloscopio) = data_rx_value(contatore_oscilloscopio) - 2500
+                    ' The x position is the sample index divided by the speed, so speed * 1000 samples
+                    ' always span about 1000 pixels. At speed 3, sample 2999 lands on x = 999.
+                    contatore2 = Int(contatore_oscilloscopio / velocità_oscilloscopio)
 
-                        Case 2
-                            data_rx_value(contatore_oscilloscopio) = 2500 - data_rx_value(contatore_oscilloscopio)
+                    ' divisore_scala is the threshold row on the same scale as the samples. A row at
+                    ' or above the line means the sample reached the threshold, and in mode 1 only
+                    ' those segments use the red pen.
+                    If data_rx_value(contatore_oscilloscopio) <= divisore_scala Then
 
-                        Case 3
+                        If MODO_LAVORO = 1 Then
+                            grafica.DrawLine(blackPen, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
+                        Else
+                            grafica.DrawLine(Penna20, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
+                        End If
 
-                            data_rx_value(contatore_oscilloscopio) = 0
-
-                    End Select
-
-                    ' Both sides of the 2500 midpoint fold onto the same row, and a larger
-                    ' distance gives a smaller y, which is higher on screen. Readings of 2700 and
-                    ' 2300 both give 200, then (2500 - 200) / 10 = 230. A reading of 2500 gives
-                    ' the bottom row, 250. Readings from 0 to 5000 land on rows 0 to 250.
-                    data_rx_value(contatore_oscilloscopio) = Int((2500 - data_rx_value(contatore_oscilloscopio)) / 10)
-
-                End If
-
-            Next
-
-            start_oscilloscope = 1
-            end_oscilloscope = data_rx_value(1)
-
-            For contatore_oscilloscopio = 2 To valore_trasmit
-
-                ' The x position is the sample index divided by the speed, so speed * 1000 samples
-                ' always span about 1000 pixels. At speed 3, sample 2999 lands on x = 999.
-                contatore2 = Int(contatore_oscilloscopio / velocità_oscilloscopio)
-
-                ' divisore_scala is the threshold row on the same scale as the samples. A row at
-                ' or above the line means the sample reached the threshold, and in mode 1 only
-                ' those segments use the red pen.
-                If data_rx_value(contatore_oscilloscopio) <= divisore_scala Then
-
-                    If MODO_LAVORO = 1 Then
-                        grafica.DrawLine(blackPen, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
                     Else
                         grafica.DrawLine(Penna20, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
+
                     End If
 
-                Else
-                    grafica.DrawLine(Penna20, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
+                    start_oscilloscope = Int(contatore_oscilloscopio / velocità_oscilloscopio)
+                    end_oscilloscope = data_rx_value(contatore_oscilloscopio)
 
-                End If
+                Next
 
-                start_oscilloscope = Int(contatore_oscilloscopio / velocità_oscilloscopio)
-                end_oscilloscope = data_rx_value(contatore_oscilloscopio)
-
-            Next
-
+            Else
+                MsgBox("wrong serial data", MsgBoxStyle.Critical, "WS 2019 T4")
+            End If
+        Finally
+            GroupBox1.Enabled = True
+            GroupBox4.Enabled = True
+            GroupBox9.Enabled = True
+            GroupBox10.Enabled = True
+            Button75.Enabled = True
+            Button76.Enabled = True
+            Button77.Enabled = True
+            Button78.Enabled = True
             grafica.Dispose()
-        Else
-            MsgBox("wrong serial data", MsgBoxStyle.Critical, "WS 2019 T4")
-        End If
-
-        GroupBox1.Enabled = True
-        GroupBox4.Enabled = True
-        GroupBox9.Enabled = True
-        GroupBox10.Enabled = True
-        Button75.Enabled = True
-        Button76.Enabled = True
-        Button77.Enabled = True
-        Button78.Enabled = True
+            blackPen.Dispose()
+            bianca_Pen.Dispose()
+            rosa_pen.Dispose()
+            grigia_pen.Dispose()
+        End Try
 
 
-        ProgressBar1.Value = indice_ricezione
+        ProgressBar1.Value = Math.Min(indice_ricezione, indice_trasmissione)
 
     End Function
 

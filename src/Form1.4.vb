@@ -102,10 +102,10 @@ Partial Public Class Form1
     Public Function My_delay(ByVal mSec As UShort)
 
         Dim factor As Long = Environment.TickCount
-        Dim lEnd As Long = Environment.TickCount + mSec
         ' Application.DoEvents keeps the form painting and lets clicks and Timer1 ticks run inside
-        ' this wait, so every caller can be re-entered before it resumes.
-        Do Until (lEnd <= Environment.TickCount)
+        ' this wait, so every caller can be re-entered before it resumes. The elapsed time is
+        ' taken modulo 2^32, so the wait also ends when the tick counter wraps to negative.
+        Do Until ((Environment.TickCount - factor) And &HFFFFFFFFL) >= mSec
             Application.DoEvents()
         Loop
 
@@ -122,6 +122,7 @@ Partial Public Class Form1
         myPen = New Pen(System.Drawing.Color.Red, 1)
         formGraphics.Clear(Color.Blue)
         formGraphics.Dispose()
+        myPen.Dispose()
     End Function
 
     Private Sub PictureBox1_Paint(sender As Object, e As PaintEventArgs) Handles PictureBox1.Paint
@@ -142,21 +143,24 @@ Partial Public Class Form1
             Button39.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             Button14.BackColor = Color.Red
-            My_delay(200)
             Timer1.Enabled = False
             Button13.Enabled = False
             Button15.Enabled = False
             Button16.Enabled = False
+            My_delay(200)
 
-            Leggi_oscilloscopio(2)
-            Show_mesured_times()
-            Button14.BackColor = Color.Silver
-            Stato_Button13 = 0
-            Button39.Enabled = True
-            Button13.Enabled = True
-            Button15.Enabled = True
-            Button16.Enabled = True
-            Me.Cursor = Cursors.Default
+            Try
+                Leggi_oscilloscopio(2)
+                Show_mesured_times()
+            Finally
+                Button14.BackColor = Color.Silver
+                Stato_Button13 = 0
+                Button39.Enabled = True
+                Button13.Enabled = True
+                Button15.Enabled = True
+                Button16.Enabled = True
+                Me.Cursor = Cursors.Default
+            End Try
         End If
         ' In Run mode the first click starts continuous reading through Timer1 and locks the other
         ' channel buttons.
@@ -186,23 +190,26 @@ Partial Public Class Form1
         Me.Cursor = Cursors.WaitCursor
         If Button13.BackColor = Color.Silver And Button39.Text = "Single" And Stato_Button13 = 0 Then
             Button13.BackColor = Color.Red
-            My_delay(200)
             Button39.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             Timer1.Enabled = False
             Button14.Enabled = False
             Button15.Enabled = False
             Button16.Enabled = False
+            My_delay(200)
 
-            Leggi_oscilloscopio(1)
-            Show_mesured_times()
-            Stato_Button13 = 0
-            Button39.Enabled = True
-            Button14.Enabled = True
-            Button15.Enabled = True
-            Button16.Enabled = True
-            Me.Cursor = Cursors.Default
-            Button13.BackColor = Color.Silver
+            Try
+                Leggi_oscilloscopio(1)
+                Show_mesured_times()
+            Finally
+                Stato_Button13 = 0
+                Button39.Enabled = True
+                Button14.Enabled = True
+                Button15.Enabled = True
+                Button16.Enabled = True
+                Me.Cursor = Cursors.Default
+                Button13.BackColor = Color.Silver
+            End Try
         End If
         If Button13.BackColor = Color.Silver And Button39.Text = "Run" Then
             Button13.BackColor = Color.Red
@@ -250,20 +257,23 @@ Partial Public Class Form1
             Button39.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             Button15.BackColor = Color.Red
-            My_delay(200)
             Timer1.Enabled = False
             Button13.Enabled = False
             Button14.Enabled = False
             Button16.Enabled = False
-            Leggi_oscilloscopio(3)
-            Show_mesured_times()
-            Button15.BackColor = Color.Silver
-            Stato_Button13 = 0
-            Button39.Enabled = True
-            Button13.Enabled = True
-            Button14.Enabled = True
-            Button16.Enabled = True
-            Me.Cursor = Cursors.Default
+            My_delay(200)
+            Try
+                Leggi_oscilloscopio(3)
+                Show_mesured_times()
+            Finally
+                Button15.BackColor = Color.Silver
+                Stato_Button13 = 0
+                Button39.Enabled = True
+                Button13.Enabled = True
+                Button14.Enabled = True
+                Button16.Enabled = True
+                Me.Cursor = Cursors.Default
+            End Try
         End If
         If Button15.BackColor = Color.Silver And Button39.Text = "Run" Then
             Button39.Enabled = False
@@ -291,20 +301,23 @@ Partial Public Class Form1
             Button39.Enabled = False
             Me.Cursor = Cursors.WaitCursor
             Button16.BackColor = Color.Red
-            My_delay(200)
             Timer1.Enabled = False
             Button13.Enabled = False
             Button14.Enabled = False
             Button15.Enabled = False
-            Leggi_oscilloscopio(4)
-            Show_mesured_times()
-            Button16.BackColor = Color.Silver
-            Stato_Button13 = 0
-            Button39.Enabled = True
-            Button13.Enabled = True
-            Button14.Enabled = True
-            Button15.Enabled = True
-            Me.Cursor = Cursors.Default
+            My_delay(200)
+            Try
+                Leggi_oscilloscopio(4)
+                Show_mesured_times()
+            Finally
+                Button16.BackColor = Color.Silver
+                Stato_Button13 = 0
+                Button39.Enabled = True
+                Button13.Enabled = True
+                Button14.Enabled = True
+                Button15.Enabled = True
+                Me.Cursor = Cursors.Default
+            End Try
         End If
         If Button16.BackColor = Color.Silver And Button39.Text = "Run" Then
             Button39.Enabled = False

@@ -487,6 +487,7 @@ Partial Public Class Form1
                 ' The device reports the version times 100, so a value of "0123" is shown as 1.23.
                 ' Str adds a leading space before the number.
                 Label12.Text = "Hardware version  .................................." & Str(versione_hw / 100)
+                Label12.BackColor = GroupBox1.BackColor
 
             Else
 

@@ -535,13 +535,13 @@ Partial Public Class Form1
 
                             Button3.BackColor = Color.Silver
                             Button2.BackColor = Color.LawnGreen
-                        Else
+                        ElseIf porta_comunicazione = "COM" Then
                             Button1.Text = "Search Com Port"
                             Button1.BackColor = Color.Red
                             Button1.Enabled = True
                             Button2.Enabled = False
                         End If
-                    Else
+                    ElseIf porta_comunicazione = "COM" Then
                         Button1.Text = "Search Com Port"
                         Button1.BackColor = Color.Red
                         Button1.Enabled = True

@@ -122,4 +122,56 @@ Public Class CaptureTests
                    Assert.Empty(Rows(form))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ChannelAndModeButtonsAreLockedWhileASingleReadWaits()
+        Ui.Run(Sub()
+                   Dim form = Connected()
+                   Dim buttons = {"Button13", "Button14", "Button15", "Button16", "Button39"}
+                   For Each read In {"Button14", "Button13"}
+                       Dim before = BoardFrames("DATA;").Count
+                       Using clicker As New Windows.Forms.Timer() With {.Interval = 20}
+                           AddHandler clicker.Tick,
+                               Sub()
+                                   For Each other In buttons.Where(Function(b) b <> read).Select(Function(b) Find(Of Button)(form, b))
+                                       If other.Enabled Then other.PerformClick()
+                                   Next
+                               End Sub
+                           clicker.Start()
+                           Find(Of Button)(form, read).PerformClick()
+                       End Using
+                       Assert.Equal("Channel  n." & (Array.IndexOf(buttons, read) + 1), Text(form, "Label5"))
+                       Assert.Equal("Single", Text(form, "Button39"))
+                       Assert.Equal(before + 1, BoardFrames("DATA;").Count)
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TextLeftOnTheLineGivesTheWrongDataMessage()
+        Ui.Run(Sub()
+                   Dim form = Connected()
+                   Using StrayProbe(form.porta_comunicazione)
+                       Pump(300)
+                       Using Answer("OK")
+                           Click(form, "Button16")
+                       End Using
+                   End Using
+                   Assert.Contains(Answered, Function(t) t.Contains("wrong serial data"))
+                   Assert.True(Find(Of GroupBox)(form, "GroupBox4").Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub APortThatFailsToOpenLeavesTheChartAndReadButtonsUsable()
+        Ui.Run(Sub()
+                   Dim form = Connected()
+                   form.porta_comunicazione = Path.Combine(Path.GetTempPath(), "no-such-port")
+                   Assert.ThrowsAny(Of Exception)(Sub() Click(form, "Button16"))
+                   For Each name In {"GroupBox1", "GroupBox4", "Button77", "Button13", "Button16", "Button39"}
+                       Assert.True(Find(Of Control)(form, name).Enabled, name & " is left disabled")
+                   Next
+                   Assert.Equal(Color.Silver, Back(form, "Button16"))
+               End Sub)
+    End Sub
 End Class

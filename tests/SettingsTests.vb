@@ -247,9 +247,11 @@ Public Class SettingsTests
                    Find(Of VScrollBar)(form, "VScrollBar3").Value = 0
                    form.Leggi_offset_segnali(3, Read)
                    Assert.Equal(200, Find(Of VScrollBar)(form, "VScrollBar3").Value)
+                   Find(Of Button)(form, "Button67").BackColor = Color.Red
                    form.Calcola_offset_segnali(3, "0003", 0, Write)
                    Assert.Equal(125, Find(Of VScrollBar)(form, "VScrollBar3").Value)
                    Assert.Equal("OffSet  ch3  125", Text(form, "Button67"))
+                   Assert.Equal(Color.Silver, Back(form, "Button67"))
 
                    form.Leggi_v_ref_amp(Read)
                    Assert.Equal("Vref 2500", Text(form, "Button88"))

@@ -188,4 +188,15 @@ Public Module Board
             Return Split(reader.ReadToEnd(), vbLf).Where(Function(l) l.StartsWith("<- ") And l.Contains(text)).ToList()
         End Using
     End Function
+
+    ''' <summary>
+    ''' Opens the board's line beside the program and sends the board a probe, whose reply is left
+    ''' unread on the line for the program to take in with its own next read.
+    ''' </summary>
+    Public Function StrayProbe(port As String) As IO.Ports.SerialPort
+        Dim line As New IO.Ports.SerialPort(port, 115200)
+        line.Open()
+        line.WriteLine("ff8012130804196000000000000000000000srch;" & vbCr)
+        Return line
+    End Function
 End Module
