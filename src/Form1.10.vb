@@ -392,14 +392,15 @@ Partial Public Class Form1
 
             My_delay(50)
 
-            ' Each attempt waits at most about one second, measured with Environment.TickCount.
-            Dim Time1 As Long = Environment.TickCount + 1000 ' Aggiunge 1 secondo
+            ' Each attempt waits at most about one second, measured with Environment.TickCount from
+            ' the attempt's start and taken modulo 2^32, so the counter's wrap does not stop the wait.
+            Dim Time1 As Long = Environment.TickCount
             Dim Time As Long
             returnStr = ""
             Do
                 returnStr &= myPort.ReadExisting()
                 Time = Environment.TickCount
-                If Time1 < Time Then Exit Do
+                If ((Time - Time1) And &HFFFFFFFFL) > 1000 Then Exit Do
                 lenghStr = Len(returnStr)
             Loop Until lenghStr >= 43
             ' If the first attempt is short, dato_invio, not TX_COMAND, is sent and a second
@@ -410,14 +411,14 @@ Partial Public Class Form1
                 myPort.WriteLine(dato_invio)
 
 
-                Time1 = Environment.TickCount + 1000 ' Aggiunge 1 secondo
+                Time1 = Environment.TickCount
 
                 Do
                     returnStr &= myPort.ReadExisting()
                     Time = Environment.TickCount
                     ' After the second timeout lenghStr is 0, which tells callers that no reply
                     ' was received.
-                    If Time1 < Time Then lenghStr = 0 : Exit Do
+                    If ((Time - Time1) And &HFFFFFFFFL) > 1000 Then lenghStr = 0 : Exit Do
                     lenghStr = Len(returnStr)
                 Loop Until lenghStr >= 43
 

@@ -481,11 +481,10 @@ Partial Public Class Form1
                 ' Bytes still pending are dropped just before the request goes out, but text already
                 ' taken into returnStr above stays there and counts toward the expected length.
                 comPort.DiscardInBuffer()
-                ' Entries 1 to 10 hold a time budget in milliseconds for each speed setting; adding
-                ' the start tick turns the entry into an absolute deadline. Speed 3 gives start +
-                ' 6210. Entries 0 and 11 stay 0, so those speeds make the deadline the start tick and
-                ' the loop ends after one pass; any speed outside 0 to 11 is out of the array's range.
-                init_array_valori_temporali(velocità_oscilloscopio) = init_array_valori_temporali(velocità_oscilloscopio) + contatore_oscilloscopio_start
+                ' Entries 1 to 10 hold a time budget in milliseconds for each speed setting, counted
+                ' from the start tick modulo 2^32, so the counter's wrap does not stop the wait.
+                ' Speed 3 gives 6210. Entries 0 and 11 stay 0, so with those speeds the loop ends
+                ' after one pass; any speed outside 0 to 11 is out of the array's range.
                 comPort.WriteLine(dato_invio)
 
                 ' The loop blocks the UI thread. It ends when the expected character count has arrived
@@ -496,7 +495,7 @@ Partial Public Class Form1
                     indice_ricezione = Len(returnStr)
                     ProgressBar1.Value = Math.Min(indice_ricezione, indice_trasmissione)
 
-                    If init_array_valori_temporali(velocità_oscilloscopio) < contatore_oscilloscopio_stop Then
+                    If init_array_valori_temporali(velocità_oscilloscopio) < ((contatore_oscilloscopio_stop - contatore_oscilloscopio_start) And &HFFFFFFFFL) Then
 
                         Exit Do
 
