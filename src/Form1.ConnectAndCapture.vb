@@ -430,10 +430,10 @@ Partial Public Class Form1
             End If
         End If
 
-        ' The port is opened at 115200 baud with no parity for this one capture. The Using block
+        ' The port is opened at TX_SPEED with no parity for this one capture. The Using block
         ' closes it before the samples are parsed.
         Try
-            Using comPort As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, 115200, Parity.None)
+            Using comPort As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
                 If numero_ingresso < 10 Then
                     ' The channel number goes into the request as 4 digits; channel 3 becomes "0003".
                     valore_v_grid = "000" & Mid(Str(numero_ingresso), 2, 1)
@@ -475,9 +475,9 @@ Partial Public Class Form1
                 ProgressBar1.Minimum = 0
                 ProgressBar1.Maximum = indice_trasmissione
                 contatore_oscilloscopio_start = Environment.TickCount
-                ' Request layout: fixed header, then the 4-digit channel, then "0005", then the
+                ' Request layout: MAC and "55556666", then the 4-digit channel, then "0005", then the
                 ' 4-digit sample count, then oscilloscope_data_request.
-                dato_invio = "ff8012130804196055556666" & valore_v_grid & dato_invio_grid & oscilloscope_data_request
+                dato_invio = MAC & "55556666" & valore_v_grid & dato_invio_grid & oscilloscope_data_request
                 ' Bytes still pending are dropped just before the request goes out, but text already
                 ' taken into returnStr above stays there and counts toward the expected length.
                 comPort.DiscardInBuffer()

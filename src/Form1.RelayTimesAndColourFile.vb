@@ -114,8 +114,8 @@ Partial Public Class Form1
             Dim titolo As String = "WS2019 T4"
             Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
             Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            ' 6 is MsgBoxResult.Yes; answering No sends nothing.
-            If Rispostal = 6 Then
+            ' Answering No sends nothing.
+            If Rispostal = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 ' Convert.ToInt16 rounds a fractional Decimal and throws above 32767.
                 val16 = Convert.ToInt16(NumericUpDown34.Value)
@@ -217,7 +217,7 @@ Partial Public Class Form1
             Dim titolo As String = "WS2019 T4"
             Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
             Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            If Rispostal = 6 Then
+            If Rispostal = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 val16 = Convert.ToInt16(NumericUpDown35.Value)
                 Scrivi_tempo_lavoro_contatto_allarme(numero_di_serie_scheda, 2, val16, codice_scrittura_dati)
@@ -245,7 +245,7 @@ Partial Public Class Form1
             Dim titolo As String = "WS2019 T4"
             Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
             Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            If Rispostal = 6 Then
+            If Rispostal = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 val16 = Convert.ToInt16(NumericUpDown36.Value)
                 Scrivi_tempo_lavoro_contatto_allarme(numero_di_serie_scheda, 3, val16, codice_scrittura_dati)
@@ -273,7 +273,7 @@ Partial Public Class Form1
             Dim titolo As String = "WS2019 T4"
             Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
             Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            If Rispostal = 6 Then
+            If Rispostal = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 val16 = Convert.ToInt16(NumericUpDown37.Value)
                 Scrivi_tempo_lavoro_contatto_allarme(numero_di_serie_scheda, 4, val16, codice_scrittura_dati)
@@ -395,7 +395,7 @@ Partial Public Class Form1
             Dim title As String = "WS2019 T4"
             Dim style As MsgBoxStyle = MsgBoxStyle.YesNo
             Dim response As MsgBoxResult = MsgBox(message, style, title)
-            If response = 6 Then
+            If response = MsgBoxResult.Yes Then
                 Dim path_input = ""
                 Dim nomefile = "WS2019T4_Data.bin"
 
@@ -489,7 +489,7 @@ Partial Public Class Form1
                 Dim title As String = "WS2019 T4"
                 Dim style As MsgBoxStyle = MsgBoxStyle.YesNo
                 Dim response As MsgBoxResult = MsgBox(message, style, title)
-                If response = 6 Then
+                If response = MsgBoxResult.Yes Then
                     Dim path_input = ""
                     Dim nomefile = "WS2019T4_Data.bin"
 
