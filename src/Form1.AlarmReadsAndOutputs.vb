@@ -6,9 +6,6 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub Button25_Click(sender As Object, e As EventArgs) Handles Button25.Click
-        Dim ris_scrittura As Short
-        Dim my_return As String
-        Dim return_str As String
         Me.Cursor = Cursors.WaitCursor
         Button25.BackColor = Color.Red
 
@@ -54,7 +51,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button21_Click(sender As Object, e As EventArgs) Handles Button21.Click
-        Dim ris_scrittura As Short
         Me.Cursor = Cursors.WaitCursor
         Button21.BackColor = Color.Red
 
@@ -107,12 +103,8 @@ Partial Public Class Form1
         Dim str1 As String = ""
         Dim SSSS As String = ""
         Dim IIII As String = ""
-        Dim TTTT As String = ""
         Dim XXXX As String = ""
         Dim VVVV As String = ""
-        Dim myport As Array
-        Dim Port As IO.Ports.SerialPort
-        Dim RxBytes As Integer
 
         ' Each field is four decimal digits. Str() puts a leading space before a non-negative
         ' number, so Mid from position 2 drops it and the prefix pads with zeros: 7 gives "0007",
@@ -181,9 +173,6 @@ Partial Public Class Form1
         Dim TTTT As String = ""
         Dim XXXX As String = ""
         Dim VVVV As String = ""
-        Dim myport As Array
-        Dim Port As IO.Ports.SerialPort
-        Dim RxBytes As Integer
 
         If serial_number < 10 Then SSSS = "000" & Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then SSSS = "00" & Mid(Str(serial_number), 2, 2)
@@ -633,8 +622,6 @@ Partial Public Class Form1
     Private Sub Button45_Click(sender As Object, e As EventArgs) Handles Button45.Click
         Me.Cursor = Cursors.WaitCursor
         Dim ris_scrittura As Short
-        Dim return_str As String
-        Dim my_return As String
         Button45.BackColor = Color.Red
         ' Convert.ToInt16 rounds a fractional Decimal to the nearest integer, with ties going to
         ' even. It throws OverflowException outside -32768 to 32767.
@@ -655,7 +642,6 @@ Partial Public Class Form1
     Private Sub Button40_Click(sender As Object, e As EventArgs) Handles Button40.Click
         Me.Cursor = Cursors.WaitCursor
         Dim ris_scrittura As Short
-        Dim my_return As String
         Button40.BackColor = Color.Red
 
         ' Zero and negative gains are sent as codes: 0 and -1 both become 100, -2 becomes 101, and
@@ -694,7 +680,6 @@ Partial Public Class Form1
     Private Sub Button41_Click(sender As Object, e As EventArgs) Handles Button41.Click
         Me.Cursor = Cursors.WaitCursor
         Dim ris_scrittura As Short
-        Dim my_return As String
         Button41.BackColor = Color.Red
         ris_scrittura = Convert.ToInt16(NumericUpDown2.Value)
         Call Scrivi_sensibilità_allarme(numero_di_serie_scheda, 1, ris_scrittura, codice_scrittura_dati)
@@ -711,7 +696,6 @@ Partial Public Class Form1
     Private Sub Button42_Click(sender As Object, e As EventArgs) Handles Button42.Click
         Me.Cursor = Cursors.WaitCursor
         Dim ris_scrittura As Short
-        Dim my_return As String
         Button42.BackColor = Color.Red
         ris_scrittura = Convert.ToInt16(NumericUpDown3.Value)
         Call Scrivi_tempo_minimo_impulso_allarme(numero_di_serie_scheda, 1, ris_scrittura, codice_scrittura_dati)
@@ -727,7 +711,6 @@ Partial Public Class Form1
     Private Sub Button44_Click(sender As Object, e As EventArgs) Handles Button44.Click
         Me.Cursor = Cursors.WaitCursor
         Dim ris_scrittura As Short
-        Dim my_return As String
         Button44.BackColor = Color.Red
         ris_scrittura = Convert.ToInt16(NumericUpDown5.Value)
         Call Scrivi_tempo_conteggio_impulsi_allarme(numero_di_serie_scheda, 1, ris_scrittura, codice_scrittura_dati)

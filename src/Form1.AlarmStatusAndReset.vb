@@ -15,7 +15,6 @@ Partial Public Class Form1
         Dim serial As String = ""
         Dim start_serial As String = ""
         Dim selettore As String = ""
-        Dim indirizzo_dato As String = ""
         Dim dato As String = ""
 
         ' Pads to four digits. Str puts a leading space before a non-negative number, so Mid
@@ -103,7 +102,6 @@ Partial Public Class Form1
         Dim serial As String = ""
         Dim start_serial As String = ""
         Dim selettore As String = ""
-        Dim indirizzo_dato As String = ""
         Dim dato As String = ""
 
         If serial_number < 10 Then serial = "000" & Mid(Str(serial_number), 2, 1)
@@ -172,7 +170,6 @@ Partial Public Class Form1
         Dim serial As String = ""
         Dim start_serial As String = ""
         Dim selettore As String = ""
-        Dim indirizzo_dato As String = ""
         Dim dato As String = ""
 
         If serial_number < 10 Then serial = "000" & Mid(Str(serial_number), 2, 1)
@@ -258,7 +255,6 @@ Partial Public Class Form1
         Dim serial As String = ""
         Dim start_serial As String = ""
         Dim selettore As String = ""
-        Dim indirizzo_dato As String = ""
         Dim dato As String = ""
 
         ' Cleared before sending, so a failed or missing reply cannot leave a success from an

@@ -19,8 +19,6 @@ Partial Public Class Form1
         Dim MSG_a As String = ""
         Dim MSG_b As String = ""
         Dim MSG_c As String = ""
-        Dim MSG_d As String = ""
-        Dim MSG_e As String = ""
         Dim MSG_f As String = ""
 
 
@@ -125,8 +123,6 @@ Partial Public Class Form1
         Dim MSG_a As String = ""
         Dim MSG_b As String = ""
         Dim MSG_c As String = ""
-        Dim MSG_d As String = ""
-        Dim MSG_e As String = ""
         Dim MSG_f As String = ""
 
 
@@ -210,8 +206,6 @@ Partial Public Class Form1
         Dim MSG_a As String = ""
         Dim MSG_b As String = ""
         Dim MSG_c As String = ""
-        Dim MSG_d As String = ""
-        Dim MSG_e As String = ""
         Dim MSG_f As String = ""
 
         If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
@@ -333,8 +327,6 @@ Partial Public Class Form1
         Dim MSG_a As String = ""
         Dim MSG_b As String = ""
         Dim MSG_c As String = ""
-        Dim MSG_d As String = ""
-        Dim MSG_e As String = ""
         Dim MSG_f As String = ""
 
         If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
@@ -453,8 +445,6 @@ Partial Public Class Form1
         Dim MSG_a As String = ""
         Dim MSG_b As String = ""
         Dim MSG_c As String = ""
-        Dim MSG_d As String = ""
-        Dim MSG_e As String = ""
         Dim MSG_f As String = ""
 
         If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
@@ -507,8 +497,6 @@ Partial Public Class Form1
         Dim MSG_a As String = ""
         Dim MSG_b As String = ""
         Dim MSG_c As String = ""
-        Dim MSG_d As String = ""
-        Dim MSG_e As String = ""
         Dim MSG_f As String = ""
 
         If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)

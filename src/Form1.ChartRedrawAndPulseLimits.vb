@@ -11,7 +11,7 @@ Partial Public Class Form1
         Dim grafico As Graphics = PictureBox1.CreateGraphics
         Dim i As Long
         Dim x As Long
-        Dim y0, y1, y2, x0, x1 As Short
+        Dim y0, y2, x0 As Short
         Dim penna As New Pen(Color.Red, 1)
 
         Dim val_x_trace As UInt16
@@ -143,11 +143,10 @@ Partial Public Class Form1
         '--------------------------------------------------------------------------------------    
         '--------------------------------------------------
 
-        Dim y1, y2 As Short
         Dim grafico As Graphics = PictureBox1.CreateGraphics
         Dim i As Long
         Dim x As Long
-        Dim y0, y22, x0, x1 As Short
+        Dim y0, y22, x0 As Short
         Dim penna As New Pen(Color.Red, 1)
 
         Dim val_x_trace As UInt16
@@ -299,11 +298,10 @@ Partial Public Class Form1
         End If
         '----------------------------------------------------------------------
         '-----------------------------------------------
-        Dim y1, y2 As Short
         Dim grafico As Graphics = PictureBox1.CreateGraphics
         Dim i As Long
         Dim x As Long
-        Dim y0, y22, x0, x1 As Short
+        Dim y0, y22, x0 As Short
         Dim penna As New Pen(Color.Red, 1)
 
         Dim val_x_trace As UInt16
@@ -476,7 +474,6 @@ Partial Public Class Form1
         Dim num_char As String = ""
         Dim nul_num_char As String = ""
         Dim input As String = ""
-        Dim funzione_set_ingresso_connessione As String = ""
         Dim funzione_valore As String = ""
 
         ' Str puts a leading space before a non-negative number, so Mid from position 2 drops it,
@@ -594,7 +591,6 @@ Partial Public Class Form1
         Dim num_char As String = ""
         Dim nul_num_char As String = ""
         Dim input As String = ""
-        Dim funzione_set_ingresso_connessione As String = ""
         Dim funzione_valore As String = ""
 
         If serial_number < 10 Then num_char = "000" & Mid(Str(serial_number), 2, 1)

@@ -214,7 +214,6 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        Dim valore_corrente As Short = Convert.ToInt16(NumericUpDown1.Value)
         Me.Cursor = Cursors.WaitCursor
         Button4.BackColor = Color.Red
         ' The board gets 500 ms between the offset calculation and the read-back of the input
@@ -228,7 +227,6 @@ Partial Public Class Form1
         Button4.BackColor = Color.Orange
     End Sub
     Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button10.Click
-        Dim valore_corrente As Short = Convert.ToInt16(NumericUpDown12.Value)
         Me.Cursor = Cursors.WaitCursor
         Button10.BackColor = Color.Red
         Calcola_offset_segnali(2, indirizzo_calcola_offset_segnale_sensore, 0, codice_scrittura_dati_calib)
@@ -240,7 +238,6 @@ Partial Public Class Form1
         Button10.BackColor = Color.Orange
     End Sub
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
-        Dim valore_corrente As Short = Convert.ToInt16(NumericUpDown18.Value)
         Me.Cursor = Cursors.WaitCursor
         Button11.BackColor = Color.Red
         Calcola_offset_segnali(3, indirizzo_calcola_offset_segnale_sensore, 0, codice_scrittura_dati_calib)
@@ -252,7 +249,6 @@ Partial Public Class Form1
         Button11.BackColor = Color.Orange
     End Sub
     Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
-        Dim valore_corrente As Short = Convert.ToInt16(NumericUpDown24.Value)
         Me.Cursor = Cursors.WaitCursor
         Button12.BackColor = Color.Red
         Calcola_offset_segnali(4, indirizzo_calcola_offset_segnale_sensore, 0, codice_scrittura_dati_calib)
@@ -271,16 +267,6 @@ Partial Public Class Form1
     Function Leggi_oscilloscopio(numero_ingresso As Integer)
         Dim contatore_oscilloscopio As Long
         Dim contatore2 As Long
-        Dim valore_minimo As Double
-        Dim valore_massimo As Double
-        Dim valore_medio As Double
-        Dim boost_oscilloscopio As Integer = 0
-        Dim boost_oscilloscopio2 As Integer = 0
-        Dim indice_grid_end As UShort = 0
-        Dim indice_grid_start As UShort = 0
-        Dim valore_minimo_grid As String = ""
-        Dim valore_massimo_grid As String = ""
-        Dim start_grid As Short
         Dim valore_v_grid As String = ""
         Dim sign_class As Short
         Dim init_array_valori_temporali(11) As Long
@@ -293,15 +279,12 @@ Partial Public Class Form1
         Dim grigia_pen As Pen = New Pen(Color.DimGray)
         Dim start_oscilloscope As Short
         Dim end_oscilloscope As Short
-        Dim sign_grid As UShort = 0
-        Dim sign_dato_invio As UShort = 0
         Dim indice_trasmissione As Integer = 0
         Dim indice_ricezione As Integer = 0
         Dim dato_invio_grid As String
         Dim grid_valore As Short
         Dim contatore_oscilloscopio_start As Long
         Dim contatore_oscilloscopio_stop As Long
-        Dim valore As String
         Dim valore_trasmit As UShort
         Dim divisore_scala As Short
 
@@ -504,8 +487,6 @@ Partial Public Class Form1
 
                 Loop While indice_ricezione < indice_trasmissione
 
-                contatore_oscilloscopio_stop = Environment.TickCount
-                valore = Str(contatore_oscilloscopio_stop - contatore_oscilloscopio_start)
                 ProgressBar1.Value = Math.Min(indice_ricezione, indice_trasmissione)
             End Using
 

@@ -87,15 +87,10 @@ Partial Public Class Form1
     ''' </summary>
     Function Leggi_t_massimo_impulso_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim codice As String = ""
-        Dim M_Adr As String = ""
         Dim SerialNumber_HEX As String = ""
         Dim Designazione_HEX As String = "XXXX"
         Dim Adr_registro_HEX As String = ""
-        Dim Completamento_Adr_Registro As String = ""
         Dim Dati_HEX As String = ""
-        Dim Velocità_HEX As String = ""
-        Dim Nessuno1_HEX As String = ""
-        Dim Nessuno2_HEX As String = ""
 
         ' Each field is padded to four decimal digits. Str puts a leading space before a
         ' non-negative number, so Mid starts at character 2. For example, 42 gives " 42" and then
@@ -184,15 +179,10 @@ Partial Public Class Form1
     ''' </summary>
     Function Leggi_t_one_shot_impulso_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim codice As String = ""
-        Dim M_Adr As String = ""
         Dim SerialNumber_HEX As String = ""
         Dim Designazione_HEX As String = "XXXX"
         Dim Adr_registro_HEX As String = ""
-        Dim Completamento_Adr_Registro As String = ""
         Dim Dati_HEX As String = ""
-        Dim Velocità_HEX As String = ""
-        Dim Nessuno1_HEX As String = ""
-        Dim Nessuno2_HEX As String = ""
 
         If serial_number < 10 Then SerialNumber_HEX = "000" & Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then SerialNumber_HEX = "00" & Mid(Str(serial_number), 2, 2)
@@ -518,15 +508,10 @@ Partial Public Class Form1
     ''' </summary>
     Function Leggi_modo_lavoro_contatto_uscita_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim codice As String = ""
-        Dim M_Adr As String = ""
         Dim SerialNumber_HEX As String = ""
         Dim Designazione_HEX As String = "XXXX"
         Dim Adr_registro_HEX As String = ""
-        Dim Completamento_Adr_Registro As String = ""
         Dim Dati_HEX As String = ""
-        Dim Velocità_HEX As String = ""
-        Dim Nessuno1_HEX As String = ""
-        Dim Nessuno2_HEX As String = ""
         If serial_number < 10 Then SerialNumber_HEX = "000" & Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then SerialNumber_HEX = "00" & Mid(Str(serial_number), 2, 2)
         If serial_number > 99 And serial_number < 1000 Then SerialNumber_HEX = "0" & Mid(Str(serial_number), 2, 3)

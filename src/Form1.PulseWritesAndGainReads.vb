@@ -13,7 +13,6 @@ Partial Public Class Form1
         Dim serial_number_codificato As String = ""
         Dim sottorete As String = ""
         Dim ingresso_codificato As String = ""
-        Dim modulo As String = ""
         Dim valore_codificato2 As String = ""
         ' Str of a non-negative number starts with a space, so Mid from position 2 skips it, and
         ' the zeros pad the result to four digits. For example, 7 gives " 7", then "7", then
@@ -117,7 +116,6 @@ Partial Public Class Form1
         Dim serial_number_codificato As String = ""
         Dim sottorete As String = ""
         Dim ingresso_codificato As String = ""
-        Dim modulo As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
@@ -181,7 +179,6 @@ Partial Public Class Form1
         Dim serial_number_codificato As String = ""
         Dim sottorete As String = ""
         Dim ingresso_codificato As String = ""
-        Dim modulo As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
@@ -245,7 +242,6 @@ Partial Public Class Form1
         Dim serial_number_codificato As String = ""
         Dim sottorete As String = ""
         Dim ingresso_codificato As String = ""
-        Dim modulo As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
@@ -371,7 +367,6 @@ Partial Public Class Form1
         Dim serial_number_codificato As String = ""
         Dim sottorete As String = ""
         Dim ingresso_codificato As String = ""
-        Dim modulo As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)

@@ -392,7 +392,6 @@ Partial Public Class Form1
         Dim serial_str As String = ""
         Dim tipo_box As String = ""
         Dim ingresso_str As String = ""
-        Dim indirizzo_str As String = ""
         Dim valore_str As String = ""
         ' Str puts a leading space before a non-negative number, so Mid from position 2 drops it
         ' before the zero padding. For example, serial 42 becomes " 42", then "42", then "0042".
@@ -538,7 +537,6 @@ Partial Public Class Form1
         Dim serial_str As String = ""
         Dim tipo_box As String = ""
         Dim ingresso_str As String = ""
-        Dim indirizzo_str As String = ""
         Dim valore_str As String = ""
         Dim returnstr_num As Int16 = 0
 

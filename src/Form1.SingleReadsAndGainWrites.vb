@@ -31,17 +31,6 @@ Partial Public Class Form1
         For n = 1 To MAX_VAL_TIMES
             Leggi_tempo_impulsi_misurati(numero_di_serie_scheda, ingresso_scelto, n, codice_lettura_dati)
         Next
-        Dim minimo_valore As Short
-        Select Case ingresso_scelto
-            Case 1
-                minimo_valore = NumericUpDown3.Value
-            Case 2
-                minimo_valore = NumericUpDown10.Value
-            Case 3
-                minimo_valore = NumericUpDown16.Value
-            Case 4
-                minimo_valore = NumericUpDown22.Value
-        End Select
 
         ' Each row starts dark green. It turns orange when the time is at least the channel's
         ' minimum and, if that channel's max flag is 1, also below its maximum. It turns red when
@@ -108,8 +97,6 @@ Partial Public Class Form1
         Do Until ((Environment.TickCount - factor) And &HFFFFFFFFL) >= mSec
             Application.DoEvents()
         Loop
-
-        Dim result As Long = Environment.TickCount - factor
 
     End Function
 
@@ -345,7 +332,6 @@ Partial Public Class Form1
         Dim serial_number_string As String = ""
         Dim write_data_string As String = ""
         Dim ingresso_string As String = ""
-        Dim write_cod_string As String = ""
         Dim valore_string As String = ""
         'formattiamo dati in formato stringa
         If serial_number < 10 Then serial_number_string = "000" & Mid(Str(serial_number), 2, 1)
@@ -505,7 +491,6 @@ Partial Public Class Form1
         Dim serial_number_string As String = ""
         Dim write_data_string As String = ""
         Dim ingresso_string As String = ""
-        Dim write_cod_string As String = ""
         Dim valore_string As String = ""
         'formattiamo dati in formato stringa
         If serial_number < 10 Then serial_number_string = "000" & Mid(Str(serial_number), 2, 1)

@@ -14,7 +14,6 @@ Partial Public Class Form1
         Dim ingresso_scheda As String = ""
         Dim scrittura_lettura As String = ""
         Dim valore_str As String = ""
-        Dim indirizzo_com As String = ""
         Dim val_max_tempi_imp As Short = 0
 
         If serial_number < 10 Then

@@ -312,7 +312,6 @@ Partial Public Class Form1
         Dim messaggio_da_inviare As String = ""
 
         Dim str_serial_number As String = ""
-        Dim str_messaggio_da_inviare_scrittura As String = ""
         Dim chiave_indirizzo_data_da_scrivere As String = ""
         Dim indirizzo_data_da_scrivere As String = ""
         Dim data_da_scrivere As String = ""
@@ -471,7 +470,6 @@ Partial Public Class Form1
         Dim messaggio_da_inviare As String = ""
 
         Dim str_serial_number As String = ""
-        Dim str_messaggio_da_inviare_scrittura As String = ""
         Dim chiave_indirizzo_data_da_scrivere As String = ""
         Dim indirizzo_data_da_scrivere As String = ""
         Dim data_da_scrivere As String = ""

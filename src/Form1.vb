@@ -487,7 +487,6 @@ Partial Public Class Form1
         led_blinking_on = 0
     End Sub
     Sub GetSerialPortNames()
-        Dim segnalatore_individuazione As UShort = 0
         ' The first 16 characters of this probe match MAC, so a board that answers is
         ' recognised by echoing them back at the start of its reply.
         Dim Stringa_test_open_connection As String = "ff8012130804196000000000000000000000srch;" + Chr(13)
