@@ -13,7 +13,7 @@ Partial Public Class Form1
 
         Dim codice As String = ""
         Dim serial As String = ""
-        Dim start_serial As String = ""
+        Dim riempitivo As String = ""
         Dim selettore As String = ""
         Dim dato As String = ""
 
@@ -28,7 +28,7 @@ Partial Public Class Form1
 
         ' This four-character field is always sent as the same literal. It keeps the later fields
         ' at fixed offsets.
-        start_serial = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then selettore = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then selettore = "00" & Mid(Str(ingresso), 2, 2)
@@ -43,7 +43,7 @@ Partial Public Class Form1
 
         ' Field order matters. The reply check compares characters 29 to 32 of this frame with the
         ' same positions in the reply.
-        codice = MAC & serial & start_serial & selettore & indirizzo_lettura_stato_tamper & dato & cod
+        codice = MAC & serial & riempitivo & selettore & indirizzo_lettura_stato_tamper & dato & cod
 
         ' The port is opened and closed for every frame, so no handle stays open between calls. If
         ' the port cannot be opened, the exception leaves this function without changing any
@@ -100,7 +100,7 @@ Partial Public Class Form1
 
         Dim codice As String = ""
         Dim serial As String = ""
-        Dim start_serial As String = ""
+        Dim riempitivo As String = ""
         Dim selettore As String = ""
         Dim dato As String = ""
 
@@ -110,7 +110,7 @@ Partial Public Class Form1
         If serial_number > 999 Then serial = Mid(Str(serial_number), 2, 4)
 
 
-        start_serial = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then selettore = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then selettore = "00" & Mid(Str(ingresso), 2, 2)
@@ -123,7 +123,7 @@ Partial Public Class Form1
         If valore > 999 Then dato = Mid(Str(valore), 2, 4)
 
 
-        codice = MAC & serial & start_serial & selettore & indirizzo_lettura_stato_allarmi & dato & cod
+        codice = MAC & serial & riempitivo & selettore & indirizzo_lettura_stato_allarmi & dato & cod
 
         Using sp1 = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             sp1.WriteLine(codice)
@@ -168,7 +168,7 @@ Partial Public Class Form1
 
         Dim codice As String = ""
         Dim serial As String = ""
-        Dim start_serial As String = ""
+        Dim riempitivo As String = ""
         Dim selettore As String = ""
         Dim dato As String = ""
 
@@ -178,7 +178,7 @@ Partial Public Class Form1
         If serial_number > 999 Then serial = Mid(Str(serial_number), 2, 4)
 
 
-        start_serial = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then selettore = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then selettore = "00" & Mid(Str(ingresso), 2, 2)
@@ -191,7 +191,7 @@ Partial Public Class Form1
         If valore > 999 Then dato = Mid(Str(valore), 2, 4)
 
 
-        codice = MAC & serial & start_serial & selettore & indirizzo_numero_impulsi & dato & cod
+        codice = MAC & serial & riempitivo & selettore & indirizzo_numero_impulsi & dato & cod
 
         ' The checks below read the shared returnStr and lenghStr, not a value returned by
         ' RX_DATI, so they see whatever was last stored in them.
@@ -253,7 +253,7 @@ Partial Public Class Form1
 
         Dim codice As String = ""
         Dim serial As String = ""
-        Dim start_serial As String = ""
+        Dim riempitivo As String = ""
         Dim selettore As String = ""
         Dim dato As String = ""
 
@@ -267,7 +267,7 @@ Partial Public Class Form1
         If serial_number > 999 Then serial = Mid(Str(serial_number), 2, 4)
 
 
-        start_serial = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then selettore = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then selettore = "00" & Mid(Str(ingresso), 2, 2)
@@ -280,7 +280,7 @@ Partial Public Class Form1
         If valore > 999 Then dato = Mid(Str(valore), 2, 4)
 
 
-        codice = MAC & serial & start_serial & selettore & indirizzo_reset_data_default & dato & cod
+        codice = MAC & serial & riempitivo & selettore & indirizzo_reset_data_default & dato & cod
 
         Using sp1 = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             sp1.WriteLine(codice)

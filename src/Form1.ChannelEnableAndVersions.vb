@@ -16,37 +16,37 @@ Partial Public Class Form1
     ''' </summary>
     Public Function Leggi_t_minimo_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim MSG As String = ""
-        Dim MSG_a As String = ""
-        Dim MSG_b As String = ""
-        Dim MSG_c As String = ""
-        Dim MSG_f As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
 
         ' Str$ puts a leading space before a non-negative number, so Mid$ from 2 drops it. The
         ' result is padded to four digits, so 7 gives "0007" and 250 gives "0250". Above 9999 only
         ' the first four digits are kept, so 12345 is sent as "1234".
-        If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then MSG_a = "00" & Mid$(Str$(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then MSG_a = "0" & Mid$(Str$(serial_number), 2, 3)
-        If serial_number > 999 Then MSG_a = Mid$(Str$(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid$(Str$(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid$(Str$(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid$(Str$(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid$(Str$(serial_number), 2, 4)
 
-        MSG_b = "XXXX"
+        riempitivo = "XXXX"
 
-        If ingresso < 10 Then MSG_c = "000" & Mid$(Str$(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then MSG_c = "00" & Mid$(Str$(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then MSG_c = "0" & Mid$(Str$(ingresso), 2, 3)
-        If ingresso > 999 Then MSG_c = Mid$(Str$(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid$(Str$(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid$(Str$(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid$(Str$(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid$(Str$(ingresso), 2, 4)
 
 
-        If valore < 10 Then MSG_f = "000" & Mid$(Str$(valore), 2, 1)
-        If valore > 9 And valore < 100 Then MSG_f = "00" & Mid$(Str$(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then MSG_f = "0" & Mid$(Str$(valore), 2, 3)
-        If valore > 999 Then MSG_f = Mid$(Str$(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid$(Str$(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid$(Str$(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid$(Str$(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid$(Str$(valore), 2, 4)
 
         ' The frame is MAC, four-digit serial, the fixed XXXX field, four-digit channel, register
         ' address, four-digit value, then cod. The reply checks below count character positions
         ' from the start of this string.
-        MSG = MAC & MSG_a & MSG_b & MSG_c & indirizzo_tempo_minimo_impulso & MSG_f & cod
+        MSG = MAC & serial_str & riempitivo & ingresso_str & indirizzo_tempo_minimo_impulso & valore_str & cod
 
         RX_DATI(MSG)
         ' Only a 43-character reply is examined. Any other length leaves the controls and their
@@ -120,31 +120,31 @@ Partial Public Class Form1
     ''' </summary>
     Public Function Leggi_t_conteggio_impulsi_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim MSG As String = ""
-        Dim MSG_a As String = ""
-        Dim MSG_b As String = ""
-        Dim MSG_c As String = ""
-        Dim MSG_f As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
 
-        If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then MSG_a = "00" & Mid$(Str$(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then MSG_a = "0" & Mid$(Str$(serial_number), 2, 3)
-        If serial_number > 999 Then MSG_a = Mid$(Str$(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid$(Str$(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid$(Str$(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid$(Str$(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid$(Str$(serial_number), 2, 4)
 
-        MSG_b = "XXXX"
+        riempitivo = "XXXX"
 
-        If ingresso < 10 Then MSG_c = "000" & Mid$(Str$(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then MSG_c = "00" & Mid$(Str$(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then MSG_c = "0" & Mid$(Str$(ingresso), 2, 3)
-        If ingresso > 999 Then MSG_c = Mid$(Str$(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid$(Str$(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid$(Str$(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid$(Str$(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid$(Str$(ingresso), 2, 4)
 
 
-        If valore < 10 Then MSG_f = "000" & Mid$(Str$(valore), 2, 1)
-        If valore > 9 And valore < 100 Then MSG_f = "00" & Mid$(Str$(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then MSG_f = "0" & Mid$(Str$(valore), 2, 3)
-        If valore > 999 Then MSG_f = Mid$(Str$(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid$(Str$(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid$(Str$(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid$(Str$(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid$(Str$(valore), 2, 4)
 
-        MSG = MAC & MSG_a & MSG_b & MSG_c & indirizzo_tempo_conteggio_impulsi & MSG_f & cod
+        MSG = MAC & serial_str & riempitivo & ingresso_str & indirizzo_tempo_conteggio_impulsi & valore_str & cod
 
         RX_DATI(MSG)
         If lenghStr = 43 Then
@@ -203,30 +203,30 @@ Partial Public Class Form1
 
 
         Dim MSG As String = ""
-        Dim MSG_a As String = ""
-        Dim MSG_b As String = ""
-        Dim MSG_c As String = ""
-        Dim MSG_f As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
-        If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then MSG_a = "00" & Mid$(Str$(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then MSG_a = "0" & Mid$(Str$(serial_number), 2, 3)
-        If serial_number > 999 Then MSG_a = Mid$(Str$(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid$(Str$(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid$(Str$(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid$(Str$(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid$(Str$(serial_number), 2, 4)
 
-        MSG_b = "XXXX"
+        riempitivo = "XXXX"
 
-        If ingresso < 10 Then MSG_c = "000" & Mid$(Str$(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then MSG_c = "00" & Mid$(Str$(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then MSG_c = "0" & Mid$(Str$(ingresso), 2, 3)
-        If ingresso > 999 Then MSG_c = Mid$(Str$(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid$(Str$(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid$(Str$(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid$(Str$(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid$(Str$(ingresso), 2, 4)
 
 
-        If valore < 10 Then MSG_f = "000" & Mid$(Str$(valore), 2, 1)
-        If valore > 9 And valore < 100 Then MSG_f = "00" & Mid$(Str$(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then MSG_f = "0" & Mid$(Str$(valore), 2, 3)
-        If valore > 999 Then MSG_f = Mid$(Str$(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid$(Str$(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid$(Str$(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid$(Str$(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid$(Str$(valore), 2, 4)
 
-        MSG = MAC & MSG_a & MSG_b & MSG_c & indirizzo_scrittura_enable_disable_ch_X & MSG_f & cod
+        MSG = MAC & serial_str & riempitivo & ingresso_str & indirizzo_scrittura_enable_disable_ch_X & valore_str & cod
 
         ' The port is opened for this one exchange and closed by the Using block, even if an
         ' exception is thrown, so it must not be held open elsewhere at that moment.
@@ -324,32 +324,32 @@ Partial Public Class Form1
 
 
         Dim MSG As String = ""
-        Dim MSG_a As String = ""
-        Dim MSG_b As String = ""
-        Dim MSG_c As String = ""
-        Dim MSG_f As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
-        If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then MSG_a = "00" & Mid$(Str$(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then MSG_a = "0" & Mid$(Str$(serial_number), 2, 3)
-        If serial_number > 999 Then MSG_a = Mid$(Str$(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid$(Str$(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid$(Str$(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid$(Str$(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid$(Str$(serial_number), 2, 4)
 
-        MSG_b = "XXXX"
+        riempitivo = "XXXX"
 
-        If ingresso < 10 Then MSG_c = "000" & Mid$(Str$(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then MSG_c = "00" & Mid$(Str$(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then MSG_c = "0" & Mid$(Str$(ingresso), 2, 3)
-        If ingresso > 999 Then MSG_c = Mid$(Str$(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid$(Str$(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid$(Str$(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid$(Str$(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid$(Str$(ingresso), 2, 4)
 
 
-        If valore < 10 Then MSG_f = "000" & Mid$(Str$(valore), 2, 1)
-        If valore > 9 And valore < 100 Then MSG_f = "00" & Mid$(Str$(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then MSG_f = "0" & Mid$(Str$(valore), 2, 3)
-        If valore > 999 Then MSG_f = Mid$(Str$(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid$(Str$(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid$(Str$(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid$(Str$(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid$(Str$(valore), 2, 4)
 
         ' Read and write build identical frames from the same address. Any difference between them
         ' comes only from the valore and cod the caller passes.
-        MSG = MAC & MSG_a & MSG_b & MSG_c & indirizzo_scrittura_enable_disable_ch_X & MSG_f & cod
+        MSG = MAC & serial_str & riempitivo & ingresso_str & indirizzo_scrittura_enable_disable_ch_X & valore_str & cod
 
         RX_DATI(MSG)
         If lenghStr = 43 Then
@@ -442,30 +442,30 @@ Partial Public Class Form1
     Public Function Leggi_versione_hw(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
 
         Dim MSG As String = ""
-        Dim MSG_a As String = ""
-        Dim MSG_b As String = ""
-        Dim MSG_c As String = ""
-        Dim MSG_f As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
-        If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then MSG_a = "00" & Mid$(Str$(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then MSG_a = "0" & Mid$(Str$(serial_number), 2, 3)
-        If serial_number > 999 Then MSG_a = Mid$(Str$(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid$(Str$(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid$(Str$(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid$(Str$(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid$(Str$(serial_number), 2, 4)
 
-        MSG_b = "XXXX"
+        riempitivo = "XXXX"
 
-        If ingresso < 10 Then MSG_c = "000" & Mid$(Str$(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then MSG_c = "00" & Mid$(Str$(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then MSG_c = "0" & Mid$(Str$(ingresso), 2, 3)
-        If ingresso > 999 Then MSG_c = Mid$(Str$(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid$(Str$(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid$(Str$(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid$(Str$(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid$(Str$(ingresso), 2, 4)
 
 
-        If valore < 10 Then MSG_f = "000" & Mid$(Str$(valore), 2, 1)
-        If valore > 9 And valore < 100 Then MSG_f = "00" & Mid$(Str$(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then MSG_f = "0" & Mid$(Str$(valore), 2, 3)
-        If valore > 999 Then MSG_f = Mid$(Str$(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid$(Str$(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid$(Str$(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid$(Str$(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid$(Str$(valore), 2, 4)
 
-        MSG = MAC & MSG_a & MSG_b & MSG_c & indirizzo_versione_hw & MSG_f & cod
+        MSG = MAC & serial_str & riempitivo & ingresso_str & indirizzo_versione_hw & valore_str & cod
 
         RX_DATI(MSG)
         If lenghStr = 43 Then
@@ -494,30 +494,30 @@ Partial Public Class Form1
     Public Function Leggi_versione_fw(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
 
         Dim MSG As String = ""
-        Dim MSG_a As String = ""
-        Dim MSG_b As String = ""
-        Dim MSG_c As String = ""
-        Dim MSG_f As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
-        If serial_number < 10 Then MSG_a = "000" & Mid$(Str$(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then MSG_a = "00" & Mid$(Str$(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then MSG_a = "0" & Mid$(Str$(serial_number), 2, 3)
-        If serial_number > 999 Then MSG_a = Mid$(Str$(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid$(Str$(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid$(Str$(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid$(Str$(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid$(Str$(serial_number), 2, 4)
 
-        MSG_b = "XXXX"
+        riempitivo = "XXXX"
 
-        If ingresso < 10 Then MSG_c = "000" & Mid$(Str$(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then MSG_c = "00" & Mid$(Str$(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then MSG_c = "0" & Mid$(Str$(ingresso), 2, 3)
-        If ingresso > 999 Then MSG_c = Mid$(Str$(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid$(Str$(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid$(Str$(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid$(Str$(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid$(Str$(ingresso), 2, 4)
 
 
-        If valore < 10 Then MSG_f = "000" & Mid$(Str$(valore), 2, 1)
-        If valore > 9 And valore < 100 Then MSG_f = "00" & Mid$(Str$(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then MSG_f = "0" & Mid$(Str$(valore), 2, 3)
-        If valore > 999 Then MSG_f = Mid$(Str$(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid$(Str$(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid$(Str$(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid$(Str$(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid$(Str$(valore), 2, 4)
 
-        MSG = MAC & MSG_a & MSG_b & MSG_c & indirizzo_versione_fw & MSG_f & cod
+        MSG = MAC & serial_str & riempitivo & ingresso_str & indirizzo_versione_fw & valore_str & cod
 
         RX_DATI(MSG)
         If lenghStr = 43 Then

@@ -471,20 +471,20 @@ Partial Public Class Form1
         '<cr> 1 is the carriage return
 
         Dim data1 As String = ""
-        Dim num_char As String = ""
-        Dim nul_num_char As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
         Dim input As String = ""
-        Dim funzione_valore As String = ""
+        Dim valore_str As String = ""
 
         ' Str puts a leading space before a non-negative number, so Mid from position 2 drops it,
         ' and the prefix pads to 4 digits. For example, 37 becomes "0037". Above 9999, only the
         ' first four digits are kept.
-        If serial_number < 10 Then num_char = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then num_char = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then num_char = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then num_char = Mid(Str(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
 
-        nul_num_char = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then input = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then input = "00" & Mid(Str(ingresso), 2, 2)
@@ -492,15 +492,15 @@ Partial Public Class Form1
         If ingresso > 999 Then input = Mid(Str(ingresso), 2, 4)
 
         ' The value field uses the same 4-digit padding, so the frame keeps a fixed length.
-        If valore < 10 Then funzione_valore = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then funzione_valore = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then funzione_valore = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then funzione_valore = Mid(Str(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
 
         ' The frame order is MAC, board serial, the "XXXX" filler, input number, function address,
         ' value, then the write code.
-        data1 = MAC & num_char & nul_num_char & input & indirizzo_tempo_massimo_impulso &
-                      funzione_valore & cod
+        data1 = MAC & serial_str & riempitivo & input & indirizzo_tempo_massimo_impulso &
+                      valore_str & cod
 
 
         ' The port is opened for this one write and read, and the Using block closes it again even
@@ -588,30 +588,30 @@ Partial Public Class Form1
         '<cr> 1 is the carriage return
 
         Dim data1 As String = ""
-        Dim num_char As String = ""
-        Dim nul_num_char As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
         Dim input As String = ""
-        Dim funzione_valore As String = ""
+        Dim valore_str As String = ""
 
-        If serial_number < 10 Then num_char = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then num_char = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then num_char = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then num_char = Mid(Str(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
 
-        nul_num_char = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then input = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then input = "00" & Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then input = "0" & Mid(Str(ingresso), 2, 3)
         If ingresso > 999 Then input = Mid(Str(ingresso), 2, 4)
 
-        If valore < 10 Then funzione_valore = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then funzione_valore = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then funzione_valore = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then funzione_valore = Mid(Str(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
 
-        data1 = MAC & num_char & nul_num_char & input & indirizzo_tempo_one_shot_impulso &
-                      funzione_valore & cod
+        data1 = MAC & serial_str & riempitivo & input & indirizzo_tempo_one_shot_impulso &
+                      valore_str & cod
 
 
         Using Tx_port As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)

@@ -9,11 +9,11 @@ Partial Public Class Form1
     ''' Ok_read_data instead of Ok_write_data.
     ''' </summary>
     Public Function Leggi_modo_lavoro_contatto_uscita_allarme_tamper(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
-        Dim str_num_serie, zero As String
+        Dim str_num_serie, riempitivo As String
         Dim hex_num_serie, byte_ingresso, str_ingresso, byte_dato, hex_dato, dati_da_inviare As String
         hex_num_serie = ""
         str_num_serie = ""
-        zero = ""
+        riempitivo = ""
         byte_ingresso = ""
         str_ingresso = ""
         byte_dato = ""
@@ -28,7 +28,7 @@ Partial Public Class Form1
         str_num_serie = hex_num_serie
         ' A fixed four-character filler, sent as is, between the serial field and the channel
         ' field.
-        zero = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then str_ingresso = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then str_ingresso = "00" & Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then str_ingresso = "0" & Mid(Str(ingresso), 2, 3)
@@ -42,7 +42,7 @@ Partial Public Class Form1
         ' The field order is fixed. The reply checks below use the absolute positions 29, 33 and
         ' 37, so changing the length of MAC or of any earlier field shifts what those checks
         ' compare.
-        dati_da_inviare = MAC & str_num_serie & zero & byte_ingresso & indirizzo_modo_lavoro_contatto_allarme_tamper & byte_dato & cod
+        dati_da_inviare = MAC & str_num_serie & riempitivo & byte_ingresso & indirizzo_modo_lavoro_contatto_allarme_tamper & byte_dato & cod
         RX_DATI(dati_da_inviare)
         ' Only a reply of exactly 43 characters is parsed. Any other reply, including an empty or
         ' partial one, changes nothing here, so the button keeps the red the caller gave it.
@@ -81,11 +81,11 @@ Partial Public Class Form1
     ''' channel number still sends the request but updates no button.
     ''' </summary>
     Public Function Scrivi_modo_lavoro_contatto_uscita_allarme(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
-        Dim str_num_serie, zero As String
+        Dim str_num_serie, riempitivo As String
         Dim hex_num_serie, byte_ingresso, str_ingresso, byte_dato, hex_dato, dati_da_inviare As String
         hex_num_serie = ""
         str_num_serie = ""
-        zero = ""
+        riempitivo = ""
         byte_ingresso = ""
         str_ingresso = ""
         byte_dato = ""
@@ -95,7 +95,7 @@ Partial Public Class Form1
         If serial_number > 99 And serial_number < 1000 Then hex_num_serie = "0" & Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then hex_num_serie = Mid(Str(serial_number), 2, 4)
         str_num_serie = hex_num_serie
-        zero = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then str_ingresso = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then str_ingresso = "00" & Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then str_ingresso = "0" & Mid(Str(ingresso), 2, 3)
@@ -106,7 +106,7 @@ Partial Public Class Form1
         If valore > 99 And valore < 1000 Then hex_dato = "0" & Mid(Str(valore), 2, 3)
         If valore > 999 Then hex_dato = Mid(Str(valore), 2, 4)
         byte_dato = hex_dato
-        dati_da_inviare = MAC & str_num_serie & zero & byte_ingresso & indirizzo_modo_lavoro_contatti_allarme & byte_dato & cod
+        dati_da_inviare = MAC & str_num_serie & riempitivo & byte_ingresso & indirizzo_modo_lavoro_contatti_allarme & byte_dato & cod
 
         ' The port is opened for this one exchange only. Using closes it when the block ends,
         ' including when an exception is thrown.
@@ -195,11 +195,11 @@ Partial Public Class Form1
     ''' field, and the result always goes to Button92.
     ''' </summary>
     Public Function Scrivi_modo_lavoro_contatto_uscita_allarme_tamper(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
-        Dim str_num_serie, zero As String
+        Dim str_num_serie, riempitivo As String
         Dim hex_num_serie, byte_ingresso, str_ingresso, byte_dato, hex_dato, dati_da_inviare As String
         hex_num_serie = ""
         str_num_serie = ""
-        zero = ""
+        riempitivo = ""
         byte_ingresso = ""
         str_ingresso = ""
         byte_dato = ""
@@ -209,7 +209,7 @@ Partial Public Class Form1
         If serial_number > 99 And serial_number < 1000 Then hex_num_serie = "0" & Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then hex_num_serie = Mid(Str(serial_number), 2, 4)
         str_num_serie = hex_num_serie
-        zero = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then str_ingresso = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then str_ingresso = "00" & Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then str_ingresso = "0" & Mid(Str(ingresso), 2, 3)
@@ -220,7 +220,7 @@ Partial Public Class Form1
         If valore > 99 And valore < 1000 Then hex_dato = "0" & Mid(Str(valore), 2, 3)
         If valore > 999 Then hex_dato = Mid(Str(valore), 2, 4)
         byte_dato = hex_dato
-        dati_da_inviare = MAC & str_num_serie & zero & byte_ingresso & indirizzo_modo_lavoro_contatto_allarme_tamper & byte_dato & cod
+        dati_da_inviare = MAC & str_num_serie & riempitivo & byte_ingresso & indirizzo_modo_lavoro_contatto_allarme_tamper & byte_dato & cod
         Using COM3 As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             COM3.WriteLine(dati_da_inviare)
             My_delay(100)

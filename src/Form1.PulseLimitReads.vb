@@ -87,30 +87,30 @@ Partial Public Class Form1
     ''' </summary>
     Function Leggi_t_massimo_impulso_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim codice As String = ""
-        Dim SerialNumber_HEX As String = ""
-        Dim Designazione_HEX As String = "XXXX"
-        Dim Adr_registro_HEX As String = ""
-        Dim Dati_HEX As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = "XXXX"
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
         ' Each field is padded to four decimal digits. Str puts a leading space before a
         ' non-negative number, so Mid starts at character 2. For example, 42 gives " 42" and then
         ' "0042". Values above 9999 keep only their first four digits, so 65535 gives "6553".
-        If serial_number < 10 Then SerialNumber_HEX = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then SerialNumber_HEX = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then SerialNumber_HEX = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then SerialNumber_HEX = Mid(Str(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
 
-        If ingresso < 10 Then Adr_registro_HEX = "000" & Mid(Str(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then Adr_registro_HEX = "00" & Mid(Str(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then Adr_registro_HEX = "0" & Mid(Str(ingresso), 2, 3)
-        If ingresso > 999 Then Adr_registro_HEX = Mid(Str(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid(Str(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid(Str(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid(Str(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid(Str(ingresso), 2, 4)
 
-        If valore < 10 Then Dati_HEX = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then Dati_HEX = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then Dati_HEX = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then Dati_HEX = Mid(Str(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
 
-        codice = MAC & SerialNumber_HEX & Designazione_HEX & Adr_registro_HEX & indirizzo_tempo_massimo_impulso & Dati_HEX & cod
+        codice = MAC & serial_str & riempitivo & ingresso_str & indirizzo_tempo_massimo_impulso & valore_str & cod
         ' Only a 43-character reply is examined. A reply of any other length leaves every control
         ' as it was, so any red set by the caller stays.
         RX_DATI(codice)
@@ -179,27 +179,27 @@ Partial Public Class Form1
     ''' </summary>
     Function Leggi_t_one_shot_impulso_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim codice As String = ""
-        Dim SerialNumber_HEX As String = ""
-        Dim Designazione_HEX As String = "XXXX"
-        Dim Adr_registro_HEX As String = ""
-        Dim Dati_HEX As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = "XXXX"
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
-        If serial_number < 10 Then SerialNumber_HEX = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then SerialNumber_HEX = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then SerialNumber_HEX = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then SerialNumber_HEX = Mid(Str(serial_number), 2, 4)
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
 
-        If ingresso < 10 Then Adr_registro_HEX = "000" & Mid(Str(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then Adr_registro_HEX = "00" & Mid(Str(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then Adr_registro_HEX = "0" & Mid(Str(ingresso), 2, 3)
-        If ingresso > 999 Then Adr_registro_HEX = Mid(Str(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid(Str(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid(Str(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid(Str(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid(Str(ingresso), 2, 4)
 
-        If valore < 10 Then Dati_HEX = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then Dati_HEX = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then Dati_HEX = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then Dati_HEX = Mid(Str(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
 
-        codice = MAC & SerialNumber_HEX & Designazione_HEX & Adr_registro_HEX & indirizzo_tempo_one_shot_impulso & Dati_HEX & cod
+        codice = MAC & serial_str & riempitivo & ingresso_str & indirizzo_tempo_one_shot_impulso & valore_str & cod
         RX_DATI(codice)
         'verfico ok ricezione dati
         If lenghStr = 43 Then
@@ -508,26 +508,26 @@ Partial Public Class Form1
     ''' </summary>
     Function Leggi_modo_lavoro_contatto_uscita_allarme(serial_number As UInt16, ingresso As UInt16, valore As UInt16, cod As String)
         Dim codice As String = ""
-        Dim SerialNumber_HEX As String = ""
-        Dim Designazione_HEX As String = "XXXX"
-        Dim Adr_registro_HEX As String = ""
-        Dim Dati_HEX As String = ""
-        If serial_number < 10 Then SerialNumber_HEX = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then SerialNumber_HEX = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then SerialNumber_HEX = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then SerialNumber_HEX = Mid(Str(serial_number), 2, 4)
+        Dim serial_str As String = ""
+        Dim riempitivo As String = "XXXX"
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
 
-        If ingresso < 10 Then Adr_registro_HEX = "000" & Mid(Str(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then Adr_registro_HEX = "00" & Mid(Str(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then Adr_registro_HEX = "0" & Mid(Str(ingresso), 2, 3)
-        If ingresso > 999 Then Adr_registro_HEX = Mid(Str(ingresso), 2, 4)
+        If ingresso < 10 Then ingresso_str = "000" & Mid(Str(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid(Str(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid(Str(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid(Str(ingresso), 2, 4)
 
-        If valore < 10 Then Dati_HEX = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then Dati_HEX = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then Dati_HEX = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then Dati_HEX = Mid(Str(valore), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
 
-        codice = MAC & SerialNumber_HEX & Designazione_HEX & Adr_registro_HEX & indirizzo_modo_lavoro_contatti_allarme & Dati_HEX & cod
+        codice = MAC & serial_str & riempitivo & ingresso_str & indirizzo_modo_lavoro_contatti_allarme & valore_str & cod
         RX_DATI(codice)
         'verfico ok ricezione dati
         If lenghStr = 43 Then

@@ -11,7 +11,7 @@ Partial Public Class Form1
     Function Scrivi_tempo_minimo_impulso_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim valore_codificato1 As String = ""
         Dim serial_number_codificato As String = ""
-        Dim sottorete As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_codificato As String = ""
         Dim valore_codificato2 As String = ""
         ' Str of a non-negative number starts with a space, so Mid from position 2 skips it, and
@@ -23,7 +23,7 @@ Partial Public Class Form1
         ' Mid keeps at most four digits here, so the field is always four characters long.
         If serial_number > 999 Then serial_number_codificato = Mid(Str(serial_number), 2, 4)
         ' The subnet field is the fixed text "XXXX" in every command.
-        sottorete = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then ingresso_codificato = "000" + Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_codificato = "00" + Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then ingresso_codificato = "0" + Mid(Str(ingresso), 2, 3)
@@ -35,7 +35,7 @@ Partial Public Class Form1
         ' The frame is MAC, serial (4), subnet (4), input (4), register address, value (4) and
         ' cod, in that order. Changing the length of MAC or of any address string moves the
         ' characters that are compared at position 29.
-        valore_codificato1 = Me.MAC + serial_number_codificato + sottorete + ingresso_codificato + indirizzo_tempo_minimo_impulso + valore_codificato2 + cod
+        valore_codificato1 = Me.MAC + serial_number_codificato + riempitivo + ingresso_codificato + indirizzo_tempo_minimo_impulso + valore_codificato2 + cod
         ' The port is opened and closed for every command. porta_comunicazione and TX_SPEED must
         ' be set before the first call, and the port must not be held open anywhere else at that
         ' moment.
@@ -114,14 +114,14 @@ Partial Public Class Form1
     Function Scrivi_numero_impulsi_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim valore_codificato1 As String = ""
         Dim serial_number_codificato As String = ""
-        Dim sottorete As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_codificato As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
         If serial_number > 99 And serial_number < 1000 Then serial_number_codificato = "0" + Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then serial_number_codificato = Mid(Str(serial_number), 2, 4)
-        sottorete = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then ingresso_codificato = "000" + Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_codificato = "00" + Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then ingresso_codificato = "0" + Mid(Str(ingresso), 2, 3)
@@ -130,7 +130,7 @@ Partial Public Class Form1
         If valore > 9 And valore < 100 Then valore_codificato2 = "00" + Mid(Str(valore), 2, 2)
         If valore > 99 And valore < 1000 Then valore_codificato2 = "0" + Mid(Str(valore), 2, 3)
         If valore > 999 Then valore_codificato2 = Mid(Str(valore), 2, 4)
-        valore_codificato1 = Me.MAC + serial_number_codificato + sottorete + ingresso_codificato + indirizzo_numero_impulsi + valore_codificato2 + cod
+        valore_codificato1 = Me.MAC + serial_number_codificato + riempitivo + ingresso_codificato + indirizzo_numero_impulsi + valore_codificato2 + cod
         Using SerialPort1 As SerialPort = My.Computer.Ports.OpenSerialPort((porta_comunicazione), TX_SPEED, Parity.None)
             SerialPort1.WriteLine(valore_codificato1)
             My_delay(50)
@@ -177,14 +177,14 @@ Partial Public Class Form1
     Function Scrivi_tempo_conteggio_impulsi_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim valore_codificato1 As String = ""
         Dim serial_number_codificato As String = ""
-        Dim sottorete As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_codificato As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
         If serial_number > 99 And serial_number < 1000 Then serial_number_codificato = "0" + Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then serial_number_codificato = Mid(Str(serial_number), 2, 4)
-        sottorete = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then ingresso_codificato = "000" + Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_codificato = "00" + Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then ingresso_codificato = "0" + Mid(Str(ingresso), 2, 3)
@@ -193,7 +193,7 @@ Partial Public Class Form1
         If valore > 9 And valore < 100 Then valore_codificato2 = "00" + Mid(Str(valore), 2, 2)
         If valore > 99 And valore < 1000 Then valore_codificato2 = "0" + Mid(Str(valore), 2, 3)
         If valore > 999 Then valore_codificato2 = Mid(Str(valore), 2, 4)
-        valore_codificato1 = Me.MAC + serial_number_codificato + sottorete + ingresso_codificato + indirizzo_tempo_conteggio_impulsi + valore_codificato2 + cod
+        valore_codificato1 = Me.MAC + serial_number_codificato + riempitivo + ingresso_codificato + indirizzo_tempo_conteggio_impulsi + valore_codificato2 + cod
         Using SerialPort1 As SerialPort = My.Computer.Ports.OpenSerialPort((porta_comunicazione), TX_SPEED, Parity.None)
             SerialPort1.WriteLine(valore_codificato1)
             My_delay(50)
@@ -240,14 +240,14 @@ Partial Public Class Form1
     Function Leggi_guadagno_segnale(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim valore_codificato1 As String = ""
         Dim serial_number_codificato As String = ""
-        Dim sottorete As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_codificato As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
         If serial_number > 99 And serial_number < 1000 Then serial_number_codificato = "0" + Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then serial_number_codificato = Mid(Str(serial_number), 2, 4)
-        sottorete = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then ingresso_codificato = "000" + Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_codificato = "00" + Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then ingresso_codificato = "0" + Mid(Str(ingresso), 2, 3)
@@ -256,7 +256,7 @@ Partial Public Class Form1
         If valore > 9 And valore < 100 Then valore_codificato2 = "00" + Mid(Str(valore), 2, 2)
         If valore > 99 And valore < 1000 Then valore_codificato2 = "0" + Mid(Str(valore), 2, 3)
         If valore > 999 Then valore_codificato2 = Mid(Str(valore), 2, 4)
-        valore_codificato1 = Me.MAC + serial_number_codificato + sottorete + ingresso_codificato + indirizzo_guadagno_amplificatore + valore_codificato2 + cod
+        valore_codificato1 = Me.MAC + serial_number_codificato + riempitivo + ingresso_codificato + indirizzo_guadagno_amplificatore + valore_codificato2 + cod
         ' The checks below read the shared returnStr and lenghStr fields, so they only reflect
         ' this request if RX_DATI stores its reply there.
         RX_DATI(valore_codificato1)
@@ -365,14 +365,14 @@ Partial Public Class Form1
     Function Leggi_sensibilità_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim valore_codificato1 As String = ""
         Dim serial_number_codificato As String = ""
-        Dim sottorete As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_codificato As String = ""
         Dim valore_codificato2 As String = ""
         If serial_number < 10 Then serial_number_codificato = "000" + Mid(Str(serial_number), 2, 1)
         If serial_number > 9 And serial_number < 100 Then serial_number_codificato = "00" + Mid(Str(serial_number), 2, 2)
         If serial_number > 99 And serial_number < 1000 Then serial_number_codificato = "0" + Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then serial_number_codificato = Mid(Str(serial_number), 2, 4)
-        sottorete = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then ingresso_codificato = "000" + Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_codificato = "00" + Mid(Str(ingresso), 2, 2)
         If ingresso > 99 And ingresso < 1000 Then ingresso_codificato = "0" + Mid(Str(ingresso), 2, 3)
@@ -381,7 +381,7 @@ Partial Public Class Form1
         If valore > 9 And valore < 100 Then valore_codificato2 = "00" + Mid(Str(valore), 2, 2)
         If valore > 99 And valore < 1000 Then valore_codificato2 = "0" + Mid(Str(valore), 2, 3)
         If valore > 999 Then valore_codificato2 = Mid(Str(valore), 2, 4)
-        valore_codificato1 = Me.MAC + serial_number_codificato + sottorete + ingresso_codificato + indirizzo_valore_sensibilità + valore_codificato2 + cod
+        valore_codificato1 = Me.MAC + serial_number_codificato + riempitivo + ingresso_codificato + indirizzo_valore_sensibilità + valore_codificato2 + cod
         RX_DATI(valore_codificato1)
         If lenghStr = 43 Then
             valore_codificato1 = Mid(valore_codificato1, 29, 4)

@@ -8,45 +8,45 @@ Partial Public Class Form1
 
     'Lettura tempo attuazione intervento contatto allarme----------
     Public Function Leggi_tempo_lavoro_contatto_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
-        Dim joint_char As String = ""
-        Dim serial_in_hex As String = ""
-        Dim valore_NULL_in_hex As String = ""
-        Dim ingresso_in_hex As String = ""
-        Dim valore_da_scrivere_in_hex As String = ""
+        Dim comando As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
         ' Str puts a leading space before a non-negative number, so Mid from position 2 takes only
         ' the digits. The branches then zero-pad them to four characters, for example 42 becomes
         ' "0042". The field holds decimal digits. A value above 9999 keeps only its first four
         ' digits, for example 12345 gives "1234".
-        If (serial_number < 10) Then serial_in_hex = "000" + Mid(Str(serial_number), 2, 1)
-        If (serial_number > 9 And serial_number < 100) Then serial_in_hex = "00" + Mid(Str(serial_number), 2, 2)
-        If (serial_number > 99 And serial_number < 1000) Then serial_in_hex = "0" + Mid(Str(serial_number), 2, 3)
-        If (serial_number > 999) Then serial_in_hex = Mid(Str(serial_number), 2, 4)
-        valore_NULL_in_hex = "XXXX"
-        If (ingresso < 10) Then ingresso_in_hex = "000" + Mid(Str(ingresso), 2, 1)
-        If (ingresso > 9 And ingresso < 100) Then ingresso_in_hex = "00" + Mid(Str(ingresso), 2, 2)
-        If (ingresso > 99 And ingresso < 1000) Then ingresso_in_hex = "0" + Mid(Str(ingresso), 2, 3)
-        If (ingresso > 999) Then ingresso_in_hex = Mid(Str(ingresso), 2, 4)
-        If (valore < 10) Then valore_da_scrivere_in_hex = "000" + Mid(Str(valore), 2, 1)
-        If (valore > 9 And valore < 100) Then valore_da_scrivere_in_hex = "00" + Mid(Str(valore), 2, 2)
-        If (valore > 99 And valore < 1000) Then valore_da_scrivere_in_hex = "0" + Mid(Str(valore), 2, 3)
-        If (valore > 999) Then valore_da_scrivere_in_hex = Mid(Str(valore), 2, 4)
+        If (serial_number < 10) Then serial_str = "000" + Mid(Str(serial_number), 2, 1)
+        If (serial_number > 9 And serial_number < 100) Then serial_str = "00" + Mid(Str(serial_number), 2, 2)
+        If (serial_number > 99 And serial_number < 1000) Then serial_str = "0" + Mid(Str(serial_number), 2, 3)
+        If (serial_number > 999) Then serial_str = Mid(Str(serial_number), 2, 4)
+        riempitivo = "XXXX"
+        If (ingresso < 10) Then ingresso_str = "000" + Mid(Str(ingresso), 2, 1)
+        If (ingresso > 9 And ingresso < 100) Then ingresso_str = "00" + Mid(Str(ingresso), 2, 2)
+        If (ingresso > 99 And ingresso < 1000) Then ingresso_str = "0" + Mid(Str(ingresso), 2, 3)
+        If (ingresso > 999) Then ingresso_str = Mid(Str(ingresso), 2, 4)
+        If (valore < 10) Then valore_str = "000" + Mid(Str(valore), 2, 1)
+        If (valore > 9 And valore < 100) Then valore_str = "00" + Mid(Str(valore), 2, 2)
+        If (valore > 99 And valore < 1000) Then valore_str = "0" + Mid(Str(valore), 2, 3)
+        If (valore > 999) Then valore_str = Mid(Str(valore), 2, 4)
 
         ' The fields are joined with no separator, so each padded field must stay exactly four
         ' characters. Otherwise every later fixed position used in the reply checks shifts.
-        joint_char = MAC + serial_in_hex + valore_NULL_in_hex + ingresso_in_hex + indirizzo_tempo_lavoro_contatto_allarme + valore_da_scrivere_in_hex + cod
+        comando = MAC + serial_str + riempitivo + ingresso_str + indirizzo_tempo_lavoro_contatto_allarme + valore_str + cod
 
-        RX_DATI(joint_char)
+        RX_DATI(comando)
 
         ' Only a reply of exactly 43 characters is examined, using lenghStr and returnStr as they
         ' stand after RX_DATI. Any other length changes nothing, so the control keeps the colour
         ' the caller set.
         If (lenghStr = 43) Then
-            joint_char = Mid(joint_char, 29, 4)
+            comando = Mid(comando, 29, 4)
             ' The reply must echo the four characters at position 29 of the sent frame and carry
             ' Ok_read_data at positions 37 to 40. Only then is the value taken from positions 33
             ' to 36.
-            If (joint_char = Mid(returnStr, 29, 4) And Ok_read_data = Mid(returnStr, 37, 4)) Then
+            If (comando = Mid(returnStr, 29, 4) And Ok_read_data = Mid(returnStr, 37, 4)) Then
                 Select Case ingresso
                     Case 1
                         NumericUpDown34.BackColor = Color.Silver
@@ -126,32 +126,32 @@ Partial Public Class Form1
     End Sub
 
     Public Function Scrivi_tempo_lavoro_contatto_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
-        Dim joint_char As String = ""
-        Dim serial_in_hex As String = ""
-        Dim valore_NULL_in_hex As String = ""
-        Dim ingresso_in_hex As String = ""
-        Dim valore_da_scrivere_in_hex As String = ""
+        Dim comando As String = ""
+        Dim serial_str As String = ""
+        Dim riempitivo As String = ""
+        Dim ingresso_str As String = ""
+        Dim valore_str As String = ""
 
-        If (serial_number < 10) Then serial_in_hex = "000" + Mid(Str(serial_number), 2, 1)
-        If (serial_number > 9 And serial_number < 100) Then serial_in_hex = "00" + Mid(Str(serial_number), 2, 2)
-        If (serial_number > 99 And serial_number < 1000) Then serial_in_hex = "0" + Mid(Str(serial_number), 2, 3)
-        If (serial_number > 999) Then serial_in_hex = Mid(Str(serial_number), 2, 4)
-        valore_NULL_in_hex = "XXXX"
-        If (ingresso < 10) Then ingresso_in_hex = "000" + Mid(Str(ingresso), 2, 1)
-        If (ingresso > 9 And ingresso < 100) Then ingresso_in_hex = "00" + Mid(Str(ingresso), 2, 2)
-        If (ingresso > 99 And ingresso < 1000) Then ingresso_in_hex = "0" + Mid(Str(ingresso), 2, 3)
-        If (ingresso > 999) Then ingresso_in_hex = Mid(Str(ingresso), 2, 4)
-        If (valore < 10) Then valore_da_scrivere_in_hex = "000" + Mid(Str(valore), 2, 1)
-        If (valore > 9 And valore < 100) Then valore_da_scrivere_in_hex = "00" + Mid(Str(valore), 2, 2)
-        If (valore > 99 And valore < 1000) Then valore_da_scrivere_in_hex = "0" + Mid(Str(valore), 2, 3)
-        If (valore > 999) Then valore_da_scrivere_in_hex = Mid(Str(valore), 2, 4)
+        If (serial_number < 10) Then serial_str = "000" + Mid(Str(serial_number), 2, 1)
+        If (serial_number > 9 And serial_number < 100) Then serial_str = "00" + Mid(Str(serial_number), 2, 2)
+        If (serial_number > 99 And serial_number < 1000) Then serial_str = "0" + Mid(Str(serial_number), 2, 3)
+        If (serial_number > 999) Then serial_str = Mid(Str(serial_number), 2, 4)
+        riempitivo = "XXXX"
+        If (ingresso < 10) Then ingresso_str = "000" + Mid(Str(ingresso), 2, 1)
+        If (ingresso > 9 And ingresso < 100) Then ingresso_str = "00" + Mid(Str(ingresso), 2, 2)
+        If (ingresso > 99 And ingresso < 1000) Then ingresso_str = "0" + Mid(Str(ingresso), 2, 3)
+        If (ingresso > 999) Then ingresso_str = Mid(Str(ingresso), 2, 4)
+        If (valore < 10) Then valore_str = "000" + Mid(Str(valore), 2, 1)
+        If (valore > 9 And valore < 100) Then valore_str = "00" + Mid(Str(valore), 2, 2)
+        If (valore > 99 And valore < 1000) Then valore_str = "0" + Mid(Str(valore), 2, 3)
+        If (valore > 999) Then valore_str = Mid(Str(valore), 2, 4)
 
-        joint_char = MAC + serial_in_hex + valore_NULL_in_hex + ingresso_in_hex + indirizzo_tempo_lavoro_contatto_allarme + valore_da_scrivere_in_hex + cod
+        comando = MAC + serial_str + riempitivo + ingresso_str + indirizzo_tempo_lavoro_contatto_allarme + valore_str + cod
 
         ' A port is opened for this one exchange, and Using closes it even if the write or read
         ' throws.
         Using com1 As System.IO.Ports.SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, tx_speed, Parity.None)
-            com1.WriteLine(joint_char)
+            com1.WriteLine(comando)
             My_delay(50)
 
             ' ReadExisting returns only the bytes already received and does not wait. A reply
@@ -159,11 +159,11 @@ Partial Public Class Form1
             returnStr = com1.ReadExisting
             lenghStr = Len(returnStr)
             If (lenghStr = 43) Then
-                joint_char = Mid(joint_char, 29, 4)
+                comando = Mid(comando, 29, 4)
                 ' These are the same checks as for a read, except the status field must equal
                 ' Ok_write_data. The stored values come from the control, which is what was sent;
                 ' the value field of the reply is not compared.
-                If (joint_char = Mid(returnStr, 29, 4) And Ok_write_data = Mid(returnStr, 37, 4)) Then
+                If (comando = Mid(returnStr, 29, 4) And Ok_write_data = Mid(returnStr, 37, 4)) Then
                     Select Case ingresso
                         Case 1
                             NumericUpDown34.BackColor = Color.Silver

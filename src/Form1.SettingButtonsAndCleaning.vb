@@ -390,7 +390,7 @@ Partial Public Class Form1
 
         Dim serial_ok As String = ""
         Dim serial_str As String = ""
-        Dim tipo_box As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_str As String = ""
         Dim valore_str As String = ""
         ' Str puts a leading space before a non-negative number, so Mid from position 2 drops it
@@ -408,7 +408,7 @@ Partial Public Class Form1
         If serial_number > 999 Then
             serial_str = Mid(Str(serial_number), 2, 4)
         End If
-        tipo_box = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then
             ingresso_str = "000" + Mid(Str(ingresso), 2, 1)
         End If
@@ -438,7 +438,7 @@ Partial Public Class Form1
 
         ' The request is laid out as MAC, four-digit serial, the fixed "XXXX" box type, four-digit
         ' channel, the clear-signal address, four-digit value and then the command code.
-        serial_ok = MAC + serial_str + tipo_box + ingresso_str + indirizzo_pulizia_segnale_sensore + valore_str + cod
+        serial_ok = MAC + serial_str + riempitivo + ingresso_str + indirizzo_pulizia_segnale_sensore + valore_str + cod
         'Trasmetto il messaggio
         Using mycom = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             mycom.WriteLine(serial_ok)
@@ -535,7 +535,7 @@ Partial Public Class Form1
 
         Dim serial_ok As String = ""
         Dim serial_str As String = ""
-        Dim tipo_box As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_str As String = ""
         Dim valore_str As String = ""
         Dim returnstr_num As Int16 = 0
@@ -552,7 +552,7 @@ Partial Public Class Form1
         If serial_number > 999 Then
             serial_str = Mid(Str(serial_number), 2, 4)
         End If
-        tipo_box = "XXXX"
+        riempitivo = "XXXX"
         If ingresso < 10 Then
             ingresso_str = "000" + Mid(Str(ingresso), 2, 1)
         End If
@@ -579,7 +579,7 @@ Partial Public Class Form1
             valore_str = Mid(Str(valore), 2, 4)
         End If
 
-        serial_ok = MAC + serial_str + tipo_box + ingresso_str + indirizzo_tempo_impulsi_misurati + valore_str + cod
+        serial_ok = MAC + serial_str + riempitivo + ingresso_str + indirizzo_tempo_impulsi_misurati + valore_str + cod
         'Trasmetto il messaggio
         Using mycom = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             mycom.WriteLine(serial_ok)

@@ -330,7 +330,7 @@ Partial Public Class Form1
     Public Function Scrivi_guadagno_segnale(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim write_command_string As String = ""
         Dim serial_number_string As String = ""
-        Dim write_data_string As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_string As String = ""
         Dim valore_string As String = ""
         'formattiamo dati in formato stringa
@@ -339,7 +339,7 @@ Partial Public Class Form1
         If serial_number > 99 And serial_number < 1000 Then serial_number_string = "0" & Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then serial_number_string = Mid(Str(serial_number), 2, 4)
 
-        write_data_string = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then ingresso_string = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_string = "00" & Mid(Str(ingresso), 2, 2)
@@ -355,7 +355,7 @@ Partial Public Class Form1
 
         ' Field order is MAC, the 4-digit serial, "XXXX", the 4-digit channel, the gain address,
         ' the 4-digit value, then cod. WriteLine appends the port's NewLine after it.
-        write_command_string = MAC & serial_number_string & write_data_string & ingresso_string & indirizzo_guadagno_amplificatore & valore_string & cod
+        write_command_string = MAC & serial_number_string & riempitivo & ingresso_string & indirizzo_guadagno_amplificatore & valore_string & cod
 
         'ricavo le due variabili impostate, serial number e guadagno nche' compaiano sulla schermata
         Dim NumberStringX As String
@@ -489,7 +489,7 @@ Partial Public Class Form1
     Public Function Scrivi_sensibilità_allarme(ByVal serial_number As UShort, ByVal ingresso As UShort, ByVal valore As UShort, ByVal cod As String)
         Dim write_command_string As String = ""
         Dim serial_number_string As String = ""
-        Dim write_data_string As String = ""
+        Dim riempitivo As String = ""
         Dim ingresso_string As String = ""
         Dim valore_string As String = ""
         'formattiamo dati in formato stringa
@@ -498,7 +498,7 @@ Partial Public Class Form1
         If serial_number > 99 And serial_number < 1000 Then serial_number_string = "0" & Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then serial_number_string = Mid(Str(serial_number), 2, 4)
 
-        write_data_string = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then ingresso_string = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then ingresso_string = "00" & Mid(Str(ingresso), 2, 2)
@@ -513,7 +513,7 @@ Partial Public Class Form1
 
         ' This uses the same layout as the gain command, with the sensitivity address in place of
         ' the gain address.
-        write_command_string = MAC & serial_number_string & write_data_string & ingresso_string & indirizzo_valore_sensibilità & valore_string & cod
+        write_command_string = MAC & serial_number_string & riempitivo & ingresso_string & indirizzo_valore_sensibilità & valore_string & cod
 
         'ricavo le due variabili impostate, serial number e guadagno nche' compaiano sulla schermata
         Dim NumberStringX As String

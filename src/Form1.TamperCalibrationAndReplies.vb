@@ -12,7 +12,7 @@ Partial Public Class Form1
         Dim comando As String = ""
         Dim serial_number_scheda As String = ""
         Dim ingresso_scheda As String = ""
-        Dim scrittura_lettura As String = ""
+        Dim riempitivo As String = ""
         Dim valore_str As String = ""
         Dim val_max_tempi_imp As Short = 0
 
@@ -32,7 +32,7 @@ Partial Public Class Form1
             serial_number_scheda = Mid(Str(serial_number), 2, 4)
         End If
 
-        scrittura_lettura = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then
             ingresso_scheda = "000" + Mid(Str(ingresso), 2, 1)
@@ -62,7 +62,7 @@ Partial Public Class Form1
 
         ' The command is MAC, serial, "XXXX", input, the measured-pulse-time address and the
         ' value, each numeric part four digits, followed by the read or write code.
-        comando = MAC + serial_number_scheda + scrittura_lettura + ingresso_scheda + indirizzo_tempo_impulsi_misurati + valore_str + cod
+        comando = MAC + serial_number_scheda + riempitivo + ingresso_scheda + indirizzo_tempo_impulsi_misurati + valore_str + cod
 
         Using myPort As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             myPort.WriteLine(comando)
@@ -467,7 +467,7 @@ Partial Public Class Form1
         Dim comando As String = ""
         Dim serial_number_scheda As String = ""
         Dim ingresso_scheda As String = ""
-        Dim scrittura_lettura As String = ""
+        Dim riempitivo As String = ""
         Dim valore_str As String = ""
         Dim indirizzo_com As String = ""
 
@@ -484,7 +484,7 @@ Partial Public Class Form1
             serial_number_scheda = Mid(Str(serial_number), 2, 4)
         End If
 
-        scrittura_lettura = "XXXX"
+        riempitivo = "XXXX"
 
         ' Inputs outside 1 to 4 leave indirizzo_com empty, so the command is sent without an
         ' address field.
@@ -526,7 +526,7 @@ Partial Public Class Form1
             valore_str = Mid(Str(valore), 2, 4)
         End If
 
-        comando = MAC + serial_number_scheda + scrittura_lettura + ingresso_scheda + indirizzo_com + valore_str + cod
+        comando = MAC + serial_number_scheda + riempitivo + ingresso_scheda + indirizzo_com + valore_str + cod
 
         Using myPort As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             myPort.WriteLine(comando)

@@ -312,7 +312,7 @@ Partial Public Class Form1
         Dim messaggio_da_inviare As String = ""
 
         Dim str_serial_number As String = ""
-        Dim chiave_indirizzo_data_da_scrivere As String = ""
+        Dim riempitivo As String = ""
         Dim indirizzo_data_da_scrivere As String = ""
         Dim data_da_scrivere As String = ""
 
@@ -325,7 +325,7 @@ Partial Public Class Form1
         If serial_number > 999 Then str_serial_number = Mid(Str(serial_number), 2, 4)
 
         ' Sent literally as a fixed four-character field in the frame.
-        chiave_indirizzo_data_da_scrivere = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then indirizzo_data_da_scrivere = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then indirizzo_data_da_scrivere = "00" & Mid(Str(ingresso), 2, 2)
@@ -342,19 +342,19 @@ Partial Public Class Form1
         Select Case ingresso
             Case Is = 1
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch1 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch1 & data_da_scrivere & cod
 
             Case Is = 2
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch2 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch2 & data_da_scrivere & cod
 
             Case Is = 3
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch3 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch3 & data_da_scrivere & cod
 
             Case Is = 4
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch4 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch4 & data_da_scrivere & cod
 
 
         End Select
@@ -470,7 +470,7 @@ Partial Public Class Form1
         Dim messaggio_da_inviare As String = ""
 
         Dim str_serial_number As String = ""
-        Dim chiave_indirizzo_data_da_scrivere As String = ""
+        Dim riempitivo As String = ""
         Dim indirizzo_data_da_scrivere As String = ""
         Dim data_da_scrivere As String = ""
 
@@ -479,7 +479,7 @@ Partial Public Class Form1
         If serial_number > 99 And serial_number < 1000 Then str_serial_number = "0" & Mid(Str(serial_number), 2, 3)
         If serial_number > 999 Then str_serial_number = Mid(Str(serial_number), 2, 4)
 
-        chiave_indirizzo_data_da_scrivere = "XXXX"
+        riempitivo = "XXXX"
 
         If ingresso < 10 Then indirizzo_data_da_scrivere = "000" & Mid(Str(ingresso), 2, 1)
         If ingresso > 9 And ingresso < 100 Then indirizzo_data_da_scrivere = "00" & Mid(Str(ingresso), 2, 2)
@@ -494,19 +494,19 @@ Partial Public Class Form1
         Select Case ingresso
             Case Is = 1
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch1 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch1 & data_da_scrivere & cod
 
             Case Is = 2
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch2 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch2 & data_da_scrivere & cod
 
             Case Is = 3
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch3 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch3 & data_da_scrivere & cod
 
             Case Is = 4
                 'B:numero scheda+indirizzo dove scrivere + dato da scriver+ codice di scrittura: V052150671=>B0521=006706=V0
-                messaggio_da_inviare = MAC & str_serial_number & chiave_indirizzo_data_da_scrivere & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch4 & data_da_scrivere & cod
+                messaggio_da_inviare = MAC & str_serial_number & riempitivo & indirizzo_data_da_scrivere & indirizzo_enable_disable_T_Max_Pulse_ch4 & data_da_scrivere & cod
 
 
         End Select
