@@ -273,9 +273,7 @@ Partial Public Class Form1
         ' Drawing through CreateGraphics is not kept: the trace vanishes whenever PictureBox1
         ' repaints.
         Dim grafica As System.Drawing.Graphics = PictureBox1.CreateGraphics
-        Dim blackPen As Pen = New Pen(Color.Red, 1)
-        Dim bianca_Pen As Pen = New Pen(Color.Silver, 1)
-        Dim rosa_pen As Pen = New Pen(Color.MidnightBlue, 1)
+        Dim Penna_rossa As Pen = New Pen(Color.Red, 1)
         Dim grigia_pen As Pen = New Pen(Color.DimGray)
         Dim start_oscilloscope As Short
         Dim end_oscilloscope As Short
@@ -286,7 +284,7 @@ Partial Public Class Form1
         Dim contatore_oscilloscopio_start As Long
         Dim contatore_oscilloscopio_stop As Long
         Dim valore_trasmit As UShort
-        Dim divisore_scala As Short
+        Dim riga_soglia As Short
 
         init_array_valori_temporali(1) = 3070
         init_array_valori_temporali(2) = 4140
@@ -313,7 +311,7 @@ Partial Public Class Form1
         grafica.Clear(Color.Black)
 
         If MODO_LAVORO = 10 Then
-            grafica.DrawLine(blackPen, 0, 125, 1000, 125)
+            grafica.DrawLine(Penna_rossa, 0, 125, 1000, 125)
         End If
 
         Select Case numero_ingresso
@@ -321,16 +319,16 @@ Partial Public Class Form1
             Case 1
                 ' The spinner value is used directly as the index into matrice_valore_sensibilità.
                 ' Dividing by 10 puts the threshold on the same pixel scale as the folded samples.
-                divisore_scala = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
+                riga_soglia = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
 
             Case 2
-                divisore_scala = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
+                riga_soglia = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
 
             Case 3
-                divisore_scala = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
+                riga_soglia = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
 
             Case 4
-                divisore_scala = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
+                riga_soglia = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
 
         End Select
 
@@ -338,30 +336,30 @@ Partial Public Class Form1
         If Grid_enable = 1 Then
             If MODO_LAVORO = 1 Then
                 For grid_valore = 1 To 12
-                    divisore_scala = matrice_valore_sensibilità(grid_valore) / 10
-                    grafica.DrawLine(Penna10, 0, divisore_scala, 1000, divisore_scala)
+                    riga_soglia = matrice_valore_sensibilità(grid_valore) / 10
+                    grafica.DrawLine(Penna10, 0, riga_soglia, 1000, riga_soglia)
                 Next
 
-                ' The grid loop above left divisore_scala at the twelfth sensitivity level, so the
+                ' The grid loop above left riga_soglia at the twelfth sensitivity level, so the
                 ' selected channel's threshold is looked up again before its line is drawn.
                 Select Case numero_ingresso
 
                     Case 1
-                        divisore_scala = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
+                        riga_soglia = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
 
                     Case 2
-                        divisore_scala = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
+                        riga_soglia = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
 
                     Case 3
-                        divisore_scala = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
+                        riga_soglia = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
 
                     Case 4
-                        divisore_scala = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
+                        riga_soglia = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
 
                 End Select
 
 
-                grafica.DrawLine(blackPen, 0, divisore_scala, 1000, divisore_scala)
+                grafica.DrawLine(Penna_rossa, 0, riga_soglia, 1000, riga_soglia)
 
             End If
         Else
@@ -369,20 +367,20 @@ Partial Public Class Form1
             Select Case numero_ingresso
 
                 Case 1
-                    divisore_scala = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
+                    riga_soglia = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
 
                 Case 2
-                    divisore_scala = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
+                    riga_soglia = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
 
                 Case 3
-                    divisore_scala = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
+                    riga_soglia = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
 
                 Case 4
-                    divisore_scala = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
+                    riga_soglia = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
 
             End Select
 
-            grafica.DrawLine(blackPen, 0, divisore_scala, 1000, divisore_scala)
+            grafica.DrawLine(Penna_rossa, 0, riga_soglia, 1000, riga_soglia)
 
         End If
 
@@ -395,7 +393,7 @@ Partial Public Class Form1
             grafica.DrawLine(Penna10, 0, 5, 1000, 5)
             grafica.DrawLine(Penna10, 0, 45, 1000, 45)
             grafica.DrawLine(Penna10, 0, 85, 1000, 85)
-            grafica.DrawLine(blackPen, 0, 125, 1000, 125)
+            grafica.DrawLine(Penna_rossa, 0, 125, 1000, 125)
             grafica.DrawLine(Penna10, 0, 165, 1000, 165)
             grafica.DrawLine(Penna10, 0, 205, 1000, 205)
             grafica.DrawLine(Penna10, 0, 245, 1000, 245)
@@ -559,13 +557,13 @@ Partial Public Class Form1
                     ' always span about 1000 pixels. At speed 3, sample 2999 lands on x = 999.
                     contatore2 = Int(contatore_oscilloscopio / velocità_oscilloscopio)
 
-                    ' divisore_scala is the threshold row on the same scale as the samples. A row at
+                    ' riga_soglia is the threshold row on the same scale as the samples. A row at
                     ' or above the line means the sample reached the threshold, and in mode 1 only
                     ' those segments use the red pen.
-                    If data_rx_value(contatore_oscilloscopio) <= divisore_scala Then
+                    If data_rx_value(contatore_oscilloscopio) <= riga_soglia Then
 
                         If MODO_LAVORO = 1 Then
-                            grafica.DrawLine(blackPen, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
+                            grafica.DrawLine(Penna_rossa, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
                         Else
                             grafica.DrawLine(Penna20, start_oscilloscope, end_oscilloscope, contatore2, data_rx_value(contatore_oscilloscopio))
                         End If
@@ -593,9 +591,7 @@ Partial Public Class Form1
             Button77.Enabled = True
             Button78.Enabled = True
             grafica.Dispose()
-            blackPen.Dispose()
-            bianca_Pen.Dispose()
-            rosa_pen.Dispose()
+            Penna_rossa.Dispose()
             grigia_pen.Dispose()
         End Try
 

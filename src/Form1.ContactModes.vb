@@ -252,8 +252,8 @@ Partial Public Class Form1
     ''' opposite of the mode shown. Other mouse buttons are ignored.
     ''' </summary>
     Private Sub Button100_MouseDown(sender As Object, e As MouseEventArgs) Handles Button100.MouseDown
-        Dim pippo As Int16
-        pippo = 0
+        Dim modo_richiesto As Int16
+        modo_richiesto = 0
         If e.Button = MouseButtons.Left Then
             ' The button is set red before the exchange and only a valid reply turns it silver, so
             ' a red button afterwards means no valid answer came back.
@@ -284,11 +284,11 @@ Partial Public Class Form1
                 ' 1 requests N.O. and 0 requests N.C., the same values the reply parser maps back
                 ' to captions.
                 If Button100.Text = " ch 1    N.C " Then
-                    pippo = 1
+                    modo_richiesto = 1
                 Else
-                    pippo = 0
+                    modo_richiesto = 0
                 End If
-                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 1, pippo, codice_scrittura_dati)
+                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 1, modo_richiesto, codice_scrittura_dati)
                 If Button100.BackColor = Color.Silver Then Button100.BackColor = Color.Silver
                 Cursor = Cursors.Default
             End If
@@ -299,8 +299,8 @@ Partial Public Class Form1
     ''' Same behaviour as the Button100 handler, for channel 2.
     ''' </summary>
     Private Sub Button99_MouseDown(sender As Object, e As MouseEventArgs) Handles Button99.MouseDown
-        Dim pippo As Int16
-        pippo = 0
+        Dim modo_richiesto As Int16
+        modo_richiesto = 0
         If e.Button = MouseButtons.Left Then
             Cursor = Cursors.WaitCursor
             Button99.BackColor = Color.Red
@@ -324,11 +324,11 @@ Partial Public Class Form1
                 Cursor = Cursors.WaitCursor
                 Button99.BackColor = Color.Red
                 If Button99.Text = " ch 2    N.C " Then
-                    pippo = 1
+                    modo_richiesto = 1
                 Else
-                    pippo = 0
+                    modo_richiesto = 0
                 End If
-                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 2, pippo, codice_scrittura_dati)
+                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 2, modo_richiesto, codice_scrittura_dati)
                 If Button99.BackColor = Color.Silver Then Button99.BackColor = Color.Silver
                 Cursor = Cursors.Default
             End If
@@ -339,8 +339,8 @@ Partial Public Class Form1
     ''' Same behaviour as the Button100 handler, for channel 3.
     ''' </summary>
     Private Sub Button98_MouseDown(sender As Object, e As MouseEventArgs) Handles Button98.MouseDown
-        Dim pippo As Int16
-        pippo = 0
+        Dim modo_richiesto As Int16
+        modo_richiesto = 0
         If e.Button = MouseButtons.Left Then
             Cursor = Cursors.WaitCursor
             Button98.BackColor = Color.Red
@@ -364,11 +364,11 @@ Partial Public Class Form1
                 Cursor = Cursors.WaitCursor
                 Button98.BackColor = Color.Red
                 If Button98.Text = " ch 3    N.C " Then
-                    pippo = 1
+                    modo_richiesto = 1
                 Else
-                    pippo = 0
+                    modo_richiesto = 0
                 End If
-                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 3, pippo, codice_scrittura_dati)
+                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 3, modo_richiesto, codice_scrittura_dati)
                 If Button98.BackColor = Color.Silver Then Button98.BackColor = Color.Silver
                 Cursor = Cursors.Default
             End If
@@ -379,8 +379,8 @@ Partial Public Class Form1
     ''' Same behaviour as the Button100 handler, for channel 4.
     ''' </summary>
     Private Sub Button97_MouseDown(sender As Object, e As MouseEventArgs) Handles Button97.MouseDown
-        Dim pippo As Int16
-        pippo = 0
+        Dim modo_richiesto As Int16
+        modo_richiesto = 0
         If e.Button = MouseButtons.Left Then
             Cursor = Cursors.WaitCursor
             Button97.BackColor = Color.Red
@@ -404,11 +404,11 @@ Partial Public Class Form1
                 Cursor = Cursors.WaitCursor
                 Button97.BackColor = Color.Red
                 If Button97.Text = " ch 4    N.C " Then
-                    pippo = 1
+                    modo_richiesto = 1
                 Else
-                    pippo = 0
+                    modo_richiesto = 0
                 End If
-                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 4, pippo, codice_scrittura_dati)
+                Scrivi_modo_lavoro_contatto_uscita_allarme(numero_di_serie_scheda, 4, modo_richiesto, codice_scrittura_dati)
                 If Button97.BackColor = Color.Silver Then Button97.BackColor = Color.Silver
                 Cursor = Cursors.Default
             End If
@@ -420,8 +420,8 @@ Partial Public Class Form1
     ''' and the tamper address field selects the contact.
     ''' </summary>
     Private Sub Button92_MouseDown(sender As Object, e As MouseEventArgs) Handles Button92.MouseDown
-        Dim pippo As Int16
-        pippo = 0
+        Dim modo_richiesto As Int16
+        modo_richiesto = 0
         If e.Button = MouseButtons.Left Then
             Cursor = Cursors.WaitCursor
             Button92.BackColor = Color.Red
@@ -445,11 +445,11 @@ Partial Public Class Form1
                 Cursor = Cursors.WaitCursor
                 Button92.BackColor = Color.Red
                 If Button92.Text = "Tamper  N.C." Then
-                    pippo = 1
+                    modo_richiesto = 1
                 Else
-                    pippo = 0
+                    modo_richiesto = 0
                 End If
-                Scrivi_modo_lavoro_contatto_uscita_allarme_tamper(numero_di_serie_scheda, 1, pippo, codice_scrittura_dati)
+                Scrivi_modo_lavoro_contatto_uscita_allarme_tamper(numero_di_serie_scheda, 1, modo_richiesto, codice_scrittura_dati)
                 If Button92.BackColor = Color.Silver Then Button92.BackColor = Color.Silver
                 Cursor = Cursors.Default
             End If

@@ -90,11 +90,11 @@ Partial Public Class Form1
     ''' </summary>
     Public Function My_delay(ByVal mSec As UShort)
 
-        Dim factor As Long = Environment.TickCount
+        Dim tick_inizio As Long = Environment.TickCount
         ' Application.DoEvents keeps the form painting and lets clicks and Timer1 ticks run inside
         ' this wait, so every caller can be re-entered before it resumes. The elapsed time is
         ' taken modulo 2^32, so the wait also ends when the tick counter wraps to negative.
-        Do Until ((Environment.TickCount - factor) And &HFFFFFFFFL) >= mSec
+        Do Until ((Environment.TickCount - tick_inizio) And &HFFFFFFFFL) >= mSec
             Application.DoEvents()
         Loop
 
