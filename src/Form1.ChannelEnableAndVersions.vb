@@ -69,24 +69,24 @@ Partial Public Class Form1
                         Button42.BackColor = Color.Silver
                         ' Setting Value outside the control's Minimum..Maximum throws, so that
                         ' range must cover whatever four characters the device returns.
-                        NumericUpDown3.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown3.Value = Val(Mid(returnStr, 33, 4))
                         ' val_min_time_impulse is indexed 1 to 4 by channel and must already be
                         ' sized to hold index 4.
                         val_min_time_impulse(1) = NumericUpDown3.Value
                     Case 2
                         Button50.Text = "min. pulse time " & Str(Val(Mid(returnStr, 33, 4)))
                         Button50.BackColor = Color.Silver
-                        NumericUpDown10.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown10.Value = Val(Mid(returnStr, 33, 4))
                         val_min_time_impulse(2) = NumericUpDown10.Value
                     Case 3
                         Button56.Text = "min. pulse time " & Str(Val(Mid(returnStr, 33, 4)))
                         Button56.BackColor = Color.Silver
-                        NumericUpDown16.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown16.Value = Val(Mid(returnStr, 33, 4))
                         val_min_time_impulse(3) = NumericUpDown16.Value
                     Case 4
                         Button62.Text = "min. pulse time " & Str(Val(Mid(returnStr, 33, 4)))
                         Button62.BackColor = Color.Silver
-                        NumericUpDown22.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown22.Value = Val(Mid(returnStr, 33, 4))
                         val_min_time_impulse(4) = NumericUpDown22.Value
                 End Select
 
@@ -157,19 +157,19 @@ Partial Public Class Form1
                     Case 1
                         Button44.Text = "time count " & Str(Val(Mid(returnStr, 33, 4)))
                         Button44.BackColor = Color.Silver
-                        NumericUpDown5.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown5.Value = Val(Mid(returnStr, 33, 4))
                     Case 2
                         Button48.Text = "time count " & Str(Val(Mid(returnStr, 33, 4)))
                         Button48.BackColor = Color.Silver
-                        NumericUpDown8.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown8.Value = Val(Mid(returnStr, 33, 4))
                     Case 3
                         Button54.Text = "time count " & Str(Val(Mid(returnStr, 33, 4)))
                         Button54.BackColor = Color.Silver
-                        NumericUpDown14.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown14.Value = Val(Mid(returnStr, 33, 4))
                     Case 4
                         Button60.Text = "time count " & Str(Val(Mid(returnStr, 33, 4)))
                         Button60.BackColor = Color.Silver
-                        NumericUpDown20.Value = CDec(Val(Mid(returnStr, 33, 4)))
+                        NumericUpDown20.Value = Val(Mid(returnStr, 33, 4))
                 End Select
 
             Else

@@ -524,26 +524,26 @@ Partial Public Class Form1
                             ' On success the button shows the value sent, turns silver, and
                             ' re-enables the paired one-shot and diagnostic buttons for that
                             ' input.
-                            Button80.Text = "max pulse time " & CStr(valore)
+                            Button80.Text = "max pulse time " & valore
                             Button80.BackColor = Color.Silver
                             Button42.Enabled = True 'enable messaggio diagnostico
                             Button81.Enabled = True 'enable flag one shot
                             ' Convert.ToInt16 throws if the box value is above 32767.
                             val_max_time_impulse(1) = Convert.ToInt16(NumericUpDown26.Value)
                         Case 2
-                            Button85.Text = "max pulse time " & CStr(valore)
+                            Button85.Text = "max pulse time " & valore
                             Button85.BackColor = Color.Silver
                             Button50.Enabled = True
                             Button82.Enabled = True
                             val_max_time_impulse(2) = Convert.ToInt16(NumericUpDown31.Value)
                         Case 3
-                            Button86.Text = "max pulse time " & CStr(valore)
+                            Button86.Text = "max pulse time " & valore
                             Button86.BackColor = Color.Silver
                             Button56.Enabled = True
                             Button83.Enabled = True
                             val_max_time_impulse(3) = Convert.ToInt16(NumericUpDown32.Value)
                         Case 4
-                            Button87.Text = "max pulse time " & CStr(valore)
+                            Button87.Text = "max pulse time " & valore
                             Button87.BackColor = Color.Silver
                             Button62.Enabled = True
                             Button84.Enabled = True
@@ -630,25 +630,25 @@ Partial Public Class Form1
                             ' On success the button shows the value sent, turns silver, and
                             ' re-enables the paired max pulse and diagnostic buttons for that
                             ' input.
-                            Button81.Text = "One Shot Time " & CStr(valore)
+                            Button81.Text = "One Shot Time " & valore
                             Button81.BackColor = Color.Silver
                             Button42.Enabled = True 'enable messaggio diagnostico
                             Button80.Enabled = True
                             val_oneshot_time_impulse(1) = Convert.ToInt16(NumericUpDown27.Value)
                         Case 2
-                            Button82.Text = "One Shot Time " & CStr(valore)
+                            Button82.Text = "One Shot Time " & valore
                             Button82.BackColor = Color.Silver
                             Button50.Enabled = True
                             Button85.Enabled = True
                             val_oneshot_time_impulse(2) = Convert.ToInt16(NumericUpDown28.Value)
                         Case 3
-                            Button83.Text = "One Shot Time " & CStr(valore)
+                            Button83.Text = "One Shot Time " & valore
                             Button83.BackColor = Color.Silver
                             Button56.Enabled = True
                             Button86.Enabled = True
                             val_oneshot_time_impulse(3) = Convert.ToInt16(NumericUpDown29.Value)
                         Case 4
-                            Button84.Text = "One Shot Time " & CStr(valore)
+                            Button84.Text = "One Shot Time " & valore
                             Button84.BackColor = Color.Silver
                             Button62.Enabled = True
                             Button87.Enabled = True
