@@ -9,40 +9,34 @@ Partial Public Class Form1
     ''' Ok_read_data instead of Ok_write_data.
     ''' </summary>
     Public Function Leggi_modo_lavoro_contatto_uscita_allarme_tamper(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
-        Dim str_num_serie, riempitivo As String
-        Dim hex_num_serie, byte_ingresso, str_ingresso, byte_dato, hex_dato, dati_da_inviare As String
-        hex_num_serie = ""
-        str_num_serie = ""
+        Dim serial_str, riempitivo As String
+        Dim ingresso_str, valore_str, dati_da_inviare As String
+        serial_str = ""
         riempitivo = ""
-        byte_ingresso = ""
-        str_ingresso = ""
-        byte_dato = ""
-        hex_dato = ""
+        ingresso_str = ""
+        valore_str = ""
         ' Str puts a leading space before a non-negative number, and Mid skips it by starting at
         ' position 2. The branches then pad with zeros to four decimal digits, so 57 becomes
         ' "0057" and 1234 stays "1234".
-        If serial_number < 10 Then hex_num_serie = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then hex_num_serie = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then hex_num_serie = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then hex_num_serie = Mid(Str(serial_number), 2, 4)
-        str_num_serie = hex_num_serie
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
         ' A fixed four-character filler, sent as is, between the serial field and the channel
         ' field.
         riempitivo = "XXXX"
-        If ingresso < 10 Then str_ingresso = "000" & Mid(Str(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then str_ingresso = "00" & Mid(Str(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then str_ingresso = "0" & Mid(Str(ingresso), 2, 3)
-        If ingresso > 999 Then str_ingresso = Mid(Str(ingresso), 2, 4)
-        byte_ingresso = str_ingresso
-        If valore < 10 Then hex_dato = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then hex_dato = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then hex_dato = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then hex_dato = Mid(Str(valore), 2, 4)
-        byte_dato = hex_dato
+        If ingresso < 10 Then ingresso_str = "000" & Mid(Str(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid(Str(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid(Str(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid(Str(ingresso), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
         ' The field order is fixed. The reply checks below use the absolute positions 29, 33 and
         ' 37, so changing the length of MAC or of any earlier field shifts what those checks
         ' compare.
-        dati_da_inviare = MAC & str_num_serie & riempitivo & byte_ingresso & indirizzo_modo_lavoro_contatto_allarme_tamper & byte_dato & cod
+        dati_da_inviare = MAC & serial_str & riempitivo & ingresso_str & indirizzo_modo_lavoro_contatto_allarme_tamper & valore_str & cod
         RX_DATI(dati_da_inviare)
         ' Only a reply of exactly 43 characters is parsed. Any other reply, including an empty or
         ' partial one, changes nothing here, so the button keeps the red the caller gave it.
@@ -81,32 +75,26 @@ Partial Public Class Form1
     ''' channel number still sends the request but updates no button.
     ''' </summary>
     Public Function Scrivi_modo_lavoro_contatto_uscita_allarme(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
-        Dim str_num_serie, riempitivo As String
-        Dim hex_num_serie, byte_ingresso, str_ingresso, byte_dato, hex_dato, dati_da_inviare As String
-        hex_num_serie = ""
-        str_num_serie = ""
+        Dim serial_str, riempitivo As String
+        Dim ingresso_str, valore_str, dati_da_inviare As String
+        serial_str = ""
         riempitivo = ""
-        byte_ingresso = ""
-        str_ingresso = ""
-        byte_dato = ""
-        hex_dato = ""
-        If serial_number < 10 Then hex_num_serie = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then hex_num_serie = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then hex_num_serie = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then hex_num_serie = Mid(Str(serial_number), 2, 4)
-        str_num_serie = hex_num_serie
+        ingresso_str = ""
+        valore_str = ""
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
         riempitivo = "XXXX"
-        If ingresso < 10 Then str_ingresso = "000" & Mid(Str(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then str_ingresso = "00" & Mid(Str(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then str_ingresso = "0" & Mid(Str(ingresso), 2, 3)
-        If ingresso > 999 Then str_ingresso = Mid(Str(ingresso), 2, 4)
-        byte_ingresso = str_ingresso
-        If valore < 10 Then hex_dato = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then hex_dato = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then hex_dato = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then hex_dato = Mid(Str(valore), 2, 4)
-        byte_dato = hex_dato
-        dati_da_inviare = MAC & str_num_serie & riempitivo & byte_ingresso & indirizzo_modo_lavoro_contatti_allarme & byte_dato & cod
+        If ingresso < 10 Then ingresso_str = "000" & Mid(Str(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid(Str(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid(Str(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid(Str(ingresso), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
+        dati_da_inviare = MAC & serial_str & riempitivo & ingresso_str & indirizzo_modo_lavoro_contatti_allarme & valore_str & cod
 
         ' The port is opened for this one exchange only. Using closes it when the block ends,
         ' including when an exception is thrown.
@@ -195,32 +183,26 @@ Partial Public Class Form1
     ''' field, and the result always goes to Button92.
     ''' </summary>
     Public Function Scrivi_modo_lavoro_contatto_uscita_allarme_tamper(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
-        Dim str_num_serie, riempitivo As String
-        Dim hex_num_serie, byte_ingresso, str_ingresso, byte_dato, hex_dato, dati_da_inviare As String
-        hex_num_serie = ""
-        str_num_serie = ""
+        Dim serial_str, riempitivo As String
+        Dim ingresso_str, valore_str, dati_da_inviare As String
+        serial_str = ""
         riempitivo = ""
-        byte_ingresso = ""
-        str_ingresso = ""
-        byte_dato = ""
-        hex_dato = ""
-        If serial_number < 10 Then hex_num_serie = "000" & Mid(Str(serial_number), 2, 1)
-        If serial_number > 9 And serial_number < 100 Then hex_num_serie = "00" & Mid(Str(serial_number), 2, 2)
-        If serial_number > 99 And serial_number < 1000 Then hex_num_serie = "0" & Mid(Str(serial_number), 2, 3)
-        If serial_number > 999 Then hex_num_serie = Mid(Str(serial_number), 2, 4)
-        str_num_serie = hex_num_serie
+        ingresso_str = ""
+        valore_str = ""
+        If serial_number < 10 Then serial_str = "000" & Mid(Str(serial_number), 2, 1)
+        If serial_number > 9 And serial_number < 100 Then serial_str = "00" & Mid(Str(serial_number), 2, 2)
+        If serial_number > 99 And serial_number < 1000 Then serial_str = "0" & Mid(Str(serial_number), 2, 3)
+        If serial_number > 999 Then serial_str = Mid(Str(serial_number), 2, 4)
         riempitivo = "XXXX"
-        If ingresso < 10 Then str_ingresso = "000" & Mid(Str(ingresso), 2, 1)
-        If ingresso > 9 And ingresso < 100 Then str_ingresso = "00" & Mid(Str(ingresso), 2, 2)
-        If ingresso > 99 And ingresso < 1000 Then str_ingresso = "0" & Mid(Str(ingresso), 2, 3)
-        If ingresso > 999 Then str_ingresso = Mid(Str(ingresso), 2, 4)
-        byte_ingresso = str_ingresso
-        If valore < 10 Then hex_dato = "000" & Mid(Str(valore), 2, 1)
-        If valore > 9 And valore < 100 Then hex_dato = "00" & Mid(Str(valore), 2, 2)
-        If valore > 99 And valore < 1000 Then hex_dato = "0" & Mid(Str(valore), 2, 3)
-        If valore > 999 Then hex_dato = Mid(Str(valore), 2, 4)
-        byte_dato = hex_dato
-        dati_da_inviare = MAC & str_num_serie & riempitivo & byte_ingresso & indirizzo_modo_lavoro_contatto_allarme_tamper & byte_dato & cod
+        If ingresso < 10 Then ingresso_str = "000" & Mid(Str(ingresso), 2, 1)
+        If ingresso > 9 And ingresso < 100 Then ingresso_str = "00" & Mid(Str(ingresso), 2, 2)
+        If ingresso > 99 And ingresso < 1000 Then ingresso_str = "0" & Mid(Str(ingresso), 2, 3)
+        If ingresso > 999 Then ingresso_str = Mid(Str(ingresso), 2, 4)
+        If valore < 10 Then valore_str = "000" & Mid(Str(valore), 2, 1)
+        If valore > 9 And valore < 100 Then valore_str = "00" & Mid(Str(valore), 2, 2)
+        If valore > 99 And valore < 1000 Then valore_str = "0" & Mid(Str(valore), 2, 3)
+        If valore > 999 Then valore_str = Mid(Str(valore), 2, 4)
+        dati_da_inviare = MAC & serial_str & riempitivo & ingresso_str & indirizzo_modo_lavoro_contatto_allarme_tamper & valore_str & cod
         Using COM3 As SerialPort = My.Computer.Ports.OpenSerialPort(porta_comunicazione, TX_SPEED, Parity.None)
             COM3.WriteLine(dati_da_inviare)
             My_delay(100)
