@@ -426,8 +426,8 @@ Partial Public Class Form1
                 Dim mi_sec As UShort = velocità_oscilloscopio * 1000
                 Dim y As Short
                 Dim indice As Int64
-                Dim eplus1 As Int64
-                Dim old_e As Short
+                Dim x As Int64
+                Dim old_x As Short
                 Dim old_data_rx_value As Short
                 Dim valore_y As Integer
                 If Grid_enable = 1 Then
@@ -459,21 +459,21 @@ Partial Public Class Form1
                 g.DrawLine(penna2, 0, y, 1000, y)
                 ' Dividing each sample index by velocità_oscilloscopio gives its pixel column; for
                 ' example, with 2, sample 100 lands at x = 50. The first segment starts at 0,0
-                ' because old_e and old_data_rx_value start at zero.
+                ' because old_x and old_data_rx_value start at zero.
                 For indice = 2 To mi_sec Step 1
-                    eplus1 = Int(indice / velocità_oscilloscopio)
+                    x = Int(indice / velocità_oscilloscopio)
                     ' Screen y grows downward, so a sample at or below y is drawn on or above the
                     ' threshold line. Such samples are red only when MODO_LAVORO is 1.
                     If data_rx_value(indice) <= y Then
                         If MODO_LAVORO = 1 Then
-                            g.DrawLine(penna2, old_e, old_data_rx_value, eplus1, data_rx_value(indice))
+                            g.DrawLine(penna2, old_x, old_data_rx_value, x, data_rx_value(indice))
                         Else
-                            g.DrawLine(Penna20, old_e, old_data_rx_value, eplus1, data_rx_value(indice))
+                            g.DrawLine(Penna20, old_x, old_data_rx_value, x, data_rx_value(indice))
                         End If
                     Else
-                        g.DrawLine(Penna20, old_e, old_data_rx_value, eplus1, data_rx_value(indice))
+                        g.DrawLine(Penna20, old_x, old_data_rx_value, x, data_rx_value(indice))
                     End If
-                    old_e = Int(indice / velocità_oscilloscopio)
+                    old_x = Int(indice / velocità_oscilloscopio)
                     old_data_rx_value = data_rx_value(indice)
                 Next
                 g.Dispose()
