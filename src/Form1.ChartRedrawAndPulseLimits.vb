@@ -146,7 +146,7 @@ Partial Public Class Form1
         Dim grafico As Graphics = PictureBox1.CreateGraphics
         Dim i As Long
         Dim x As Long
-        Dim y0, y22, x0 As Short
+        Dim y0, posizione_y, x0 As Short
         Dim penna As New Pen(Color.Red, 1)
 
         Dim val_x_trace As UInt16
@@ -200,8 +200,8 @@ Partial Public Class Form1
             grafico.Clear(Color.Black)
             If Grid_enable = 1 Then
                 For idx = 1 To 12
-                    y22 = matrice_valore_sensibilità(idx) / 10
-                    grafico.DrawLine(Penna10, 0, y22, 1000, y22)
+                    posizione_y = matrice_valore_sensibilità(idx) / 10
+                    grafico.DrawLine(Penna10, 0, posizione_y, 1000, posizione_y)
                 Next
                 For ig = 0 To 1000 Step 40
                     grafico.DrawLine(Penna10, ig, 0, ig, 250)
@@ -211,18 +211,18 @@ Partial Public Class Form1
 
             Select Case ingresso_scelto
                 Case 1
-                    y22 = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
 
                 Case 2
-                    y22 = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
 
                 Case 3
-                    y22 = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
 
                 Case 4
-                    y22 = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
             End Select
-            grafico.DrawLine(penna, 0, y22, 1000, y22)
+            grafico.DrawLine(penna, 0, posizione_y, 1000, posizione_y)
 
 
             ' The first sample seeds the previous point, so the first segment starts at (0, first
@@ -231,7 +231,7 @@ Partial Public Class Form1
             For i = 2 To val_x_trace
 
                 x = Int(i / velocità_oscilloscopio)
-                If data_rx_value(i) <= y22 Then
+                If data_rx_value(i) <= posizione_y Then
                     grafico.DrawLine(penna, x0, y0, x, data_rx_value(i))
                 Else
                     grafico.DrawLine(Penna20, x0, y0, x, data_rx_value(i))
@@ -265,7 +265,7 @@ Partial Public Class Form1
             For i = 2 To val_x_trace
 
                 x = Int(i / velocità_oscilloscopio)
-                If data_rx_value(i) <= y22 Then
+                If data_rx_value(i) <= posizione_y Then
                     grafico.DrawLine(penna, x0, y0, x, data_rx_value(i))
                 Else
                     grafico.DrawLine(Penna20, x0, y0, x, data_rx_value(i))
@@ -301,7 +301,7 @@ Partial Public Class Form1
         Dim grafico As Graphics = PictureBox1.CreateGraphics
         Dim i As Long
         Dim x As Long
-        Dim y0, y22, x0 As Short
+        Dim y0, posizione_y, x0 As Short
         Dim penna As New Pen(Color.Red, 1)
 
         Dim val_x_trace As UInt16
@@ -350,8 +350,8 @@ Partial Public Class Form1
             grafico.Clear(Color.Black)
             If Grid_enable = 1 Then
                 For idx = 1 To 12
-                    y22 = matrice_valore_sensibilità(idx) / 10
-                    grafico.DrawLine(Penna10, 0, y22, 1000, y22)
+                    posizione_y = matrice_valore_sensibilità(idx) / 10
+                    grafico.DrawLine(Penna10, 0, posizione_y, 1000, posizione_y)
                 Next
                 For ig = 0 To 1000 Step 40
                     grafico.DrawLine(Penna10, ig, 0, ig, 250)
@@ -361,25 +361,25 @@ Partial Public Class Form1
 
             Select Case ingresso_scelto
                 Case 1
-                    y22 = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown2.Value) / 10
 
                 Case 2
-                    y22 = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown11.Value) / 10
 
                 Case 3
-                    y22 = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown17.Value) / 10
 
                 Case 4
-                    y22 = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
+                    posizione_y = matrice_valore_sensibilità(NumericUpDown23.Value) / 10
             End Select
-            grafico.DrawLine(penna, 0, y22, 1000, y22)
+            grafico.DrawLine(penna, 0, posizione_y, 1000, posizione_y)
 
 
             y0 = data_rx_value(1)
             For i = 2 To val_x_trace
 
                 x = Int(i / velocità_oscilloscopio)
-                If data_rx_value(i) <= y22 Then
+                If data_rx_value(i) <= posizione_y Then
                     grafico.DrawLine(penna, x0, y0, x, data_rx_value(i))
                 Else
                     grafico.DrawLine(Penna20, x0, y0, x, data_rx_value(i))
@@ -413,7 +413,7 @@ Partial Public Class Form1
             For i = 2 To val_x_trace
 
                 x = Int(i / velocità_oscilloscopio)
-                If data_rx_value(i) <= y22 Then
+                If data_rx_value(i) <= posizione_y Then
                     grafico.DrawLine(penna, x0, y0, x, data_rx_value(i))
                 Else
                     grafico.DrawLine(Penna20, x0, y0, x, data_rx_value(i))

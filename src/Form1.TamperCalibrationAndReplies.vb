@@ -675,12 +675,12 @@ Partial Public Class Form1
             End If
 
             'Visualizzazione griglia
-            For cnnc = 1 To 12
+            For idx = 1 To 12
 
                 ' A sensitivity value is divided by 10 to give the line height in pixels. For
                 ' example, 1200 draws at y 120. The division gives a Double, and assigning it to
                 ' the Short rounds it.
-                posizione_y = matrice_valore_sensibilità(cnnc) / 10
+                posizione_y = matrice_valore_sensibilità(idx) / 10
                 drawing.DrawLine(Penna10, 0, posizione_y, 1000, posizione_y)
 
             Next

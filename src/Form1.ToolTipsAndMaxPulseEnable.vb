@@ -86,13 +86,13 @@ Partial Public Class Form1
             ' CreateGraphics draws straight onto the control and the lines are not kept. Any
             ' repaint of PictureBox1 wipes them until this timer runs again.
             Grafica = PictureBox1.CreateGraphics
-            Dim Gx As Int16
+            Dim posizione_y As Int16
             For a As Integer = 1 To 12
                 ' Each sensitivity value is scaled by 1/10 to a pixel row, e.g. 1250 gives row
                 ' 125. The Double result is rounded into Int16, so 1255 gives 126, and values
                 ' above 327670 overflow.
-                Gx = matrice_valore_sensibilità(a) / 10
-                Grafica.DrawLine(Penna10, 0, Gx, 1000, Gx)
+                posizione_y = matrice_valore_sensibilità(a) / 10
+                Grafica.DrawLine(Penna10, 0, posizione_y, 1000, posizione_y)
             Next
             ' Vertical lines every 40 px from x = 0 to 1000, 26 lines, each 250 px tall.
             For a As Integer = 0 To 1000 Step 40
