@@ -97,7 +97,7 @@ Partial Public Class Form1
     End Sub
     ''' <summary>
     ''' Sends the tamper aux alarm command and shows the acknowledgment on Button69: silver for
-    ''' Ok_write_data, red for Error_vrite_data. It returns Nothing.
+    ''' Ok_write_data, red for Error_write_data. It returns Nothing.
     ''' </summary>
     Function Calcola_allarme_tamper_aux(ByVal serial_number As UInt16, ByVal ingresso As UInt16, ByVal valore As UInt16, ByVal cod As String)
         Dim str1 As String = ""
@@ -151,7 +151,7 @@ Partial Public Class Form1
                     Select Case Mid(returnStr, 37, 4)
                         Case Is = Ok_write_data
                             Button69.BackColor = Color.Silver
-                        Case Is = Error_vrite_data
+                        Case Is = Error_write_data
                             Button69.BackColor = Color.Red
                     End Select
 

@@ -112,10 +112,10 @@ Partial Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim messaggio As String = "Change relay time value ch 1. Do you want to continue?"
             Dim titolo As String = "WS2019 T4"
-            Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
-            Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
+            Dim stile As MsgBoxStyle = MsgBoxStyle.YesNo
+            Dim risposta As MsgBoxResult = MsgBox(messaggio, stile, titolo)
             ' Answering No sends nothing.
-            If Rispostal = MsgBoxResult.Yes Then
+            If risposta = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 ' Convert.ToInt16 rounds a fractional Decimal and throws above 32767.
                 val16 = Convert.ToInt16(NumericUpDown34.Value)
@@ -215,9 +215,9 @@ Partial Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim messaggio As String = "Change relay time value ch 2. Do you want to continue?"
             Dim titolo As String = "WS2019 T4"
-            Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
-            Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            If Rispostal = MsgBoxResult.Yes Then
+            Dim stile As MsgBoxStyle = MsgBoxStyle.YesNo
+            Dim risposta As MsgBoxResult = MsgBox(messaggio, stile, titolo)
+            If risposta = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 val16 = Convert.ToInt16(NumericUpDown35.Value)
                 Scrivi_tempo_lavoro_contatto_allarme(numero_di_serie_scheda, 2, val16, codice_scrittura_dati)
@@ -243,9 +243,9 @@ Partial Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim messaggio As String = "Change relay time value ch 3. Do you want to continue?"
             Dim titolo As String = "WS2019 T4"
-            Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
-            Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            If Rispostal = MsgBoxResult.Yes Then
+            Dim stile As MsgBoxStyle = MsgBoxStyle.YesNo
+            Dim risposta As MsgBoxResult = MsgBox(messaggio, stile, titolo)
+            If risposta = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 val16 = Convert.ToInt16(NumericUpDown36.Value)
                 Scrivi_tempo_lavoro_contatto_allarme(numero_di_serie_scheda, 3, val16, codice_scrittura_dati)
@@ -271,9 +271,9 @@ Partial Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim messaggio As String = "Change relay time value ch 4. Do you want to continue?"
             Dim titolo As String = "WS2019 T4"
-            Dim stylel As MsgBoxStyle = MsgBoxStyle.YesNo
-            Dim Rispostal As MsgBoxResult = MsgBox(messaggio, stylel, titolo)
-            If Rispostal = MsgBoxResult.Yes Then
+            Dim stile As MsgBoxStyle = MsgBoxStyle.YesNo
+            Dim risposta As MsgBoxResult = MsgBox(messaggio, stile, titolo)
+            If risposta = MsgBoxResult.Yes Then
                 Me.Cursor = Cursors.WaitCursor
                 val16 = Convert.ToInt16(NumericUpDown37.Value)
                 Scrivi_tempo_lavoro_contatto_allarme(numero_di_serie_scheda, 4, val16, codice_scrittura_dati)

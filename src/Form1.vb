@@ -35,7 +35,7 @@ Partial Public Class Form1
     Dim codice_scrittura_dati As String
     Dim codice_lettura_dati As String
     Dim Ok_write_data As String
-    Dim Error_vrite_data As String
+    Dim Error_write_data As String
     Dim Ok_read_data As String
 
     ''''''''''''''''' definizione indirizzi''''''''''''''''''''''''''''''
@@ -180,7 +180,7 @@ Partial Public Class Form1
         codice_scrittura_dati = "wWwW;" + Chr(13)
         codice_lettura_dati = "rRrR;" + Chr(13)
         Ok_write_data = "wWOK"
-        Error_vrite_data = "WERR"
+        Error_write_data = "WERR"
         Ok_read_data = "rROK"
         ''''''''''''''''' definizione indirizzi''''''''''''''''''''''''''''''
         indirizzo_scrittura_serial_number = "0001"
